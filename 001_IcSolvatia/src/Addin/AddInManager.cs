@@ -228,7 +228,7 @@ namespace IcSolvatia.Addin
                     IZElement enumChild = activeScene.GetFirstChild();       
                     OKEQuery.OKEQuery feCheck = new OKEQuery.OKEQuery();
                     // Only whether the call throws matters here. Its result is not used.
-                    string feResult = feCheck.getJalsarioElementType(enumChild);
+                    string feResult = feCheck.getJalsarioElementType(enumChild).ToString();
                 }
             }
             catch(Exception)
@@ -238,6 +238,85 @@ namespace IcSolvatia.Addin
                 m_ValidSolvatiaIntegration = false;
             }
         }
+        /// <summary>
+        /// Called by the host when it loads the add-in: takes the host version, makes the ribbon
+        /// commands through the site and attaches their handlers.
+        /// </summary>
+        public void InitSelf(ZAddinSite piAddinSite)
+        {
+            zAddinSite = piAddinSite;
+            m_ApplicationVersion = VersionValidation();
+
+            IZRibbonBar ribbonBar = IronCADApp.EnvironmentMgr.get_Environment(eZEnvType.Z_ENV_SCENE).GetRibbonBar(Resources.SolvaTia);
+            addOnButtonPanelManager = AddButton(ribbonBar, "PanelManager", Resources.OpenPanelManager, Resources.PanelManager);
+            addOnButtonPanelManager.OnClick += AddOnButtonPanelManager_OnClick;
+            addOnButtonPanelManager.OnUpdate += AddOnButtonPanelManager_OnUpdate;
+            addOnButtonConvertToPanel = AddButton(ribbonBar, "ConvertToPanel", "Convert to Panel", Resources.ConvertToPanel);
+            addOnButtonConvertToPanel.OnClick += AddOnButtonConvertToPanel_OnClick;
+            addOnButtonConvertToPanel.OnUpdate += AddOnButtonConvertToPanel_OnUpdate;
+            addOnButtonLibrary = AddButton(ribbonBar, "Library", Resources.OpenLibraryManager, Resources.Library);
+            addOnButtonLibrary.OnClick += AddOnButtonLibrary_OnClick;
+            addOnButtonLibrary.OnUpdate += AddOnButtonLibrary_OnUpdate;
+            addOnButtonApplyDrill = AddButton(ribbonBar, "ApplyDrill", Resources.ApplyDrill, Resources.Drill);
+            addOnButtonApplyDrill.OnClick += AddOnButtonApplyDrill_OnClick;
+            addOnButtonApplyDrill.OnUpdate += AddOnButtonApplyDrill_OnUpdate;
+            addOnButtonRemoveDrill = AddButton(ribbonBar, "RemoveDrill", Resources.RemoveDrill, Resources.DrillDelete);
+            addOnButtonRemoveDrill.OnClick += AddOnButtonRemoveDrill_OnClick;
+            addOnButtonRemoveDrill.OnUpdate += AddOnButtonRemoveDrill_OnUpdate;
+            addOnButtonUpdatePatterns = AddButton(ribbonBar, "UpdatePatterns", "Update Patterns", Resources.UpdatePatterns);
+            addOnButtonUpdatePatterns.OnClick += AddOnButtonUpdatePatterns_OnClick;
+            addOnButtonUpdatePatterns.OnUpdate += AddOnButtonUpdatePatterns_OnUpdate;
+            if (m_IcSolvatiaConfiguration.ShowSolvaTiaExportButtons)
+            {
+                addOnButtonCamExport = AddButton(ribbonBar, "CamExport", Resources.ExportCAM, Resources.CamExport);
+                addOnButtonCamExport.OnClick += AddOnButtonCamExport_OnClick;
+                addOnButtonCamExport.OnUpdate += AddOnButtonCamExport_OnUpdate;
+                addOnButtonHWDrill = AddButton(ribbonBar, "HWDrill", "HW Drill", Resources.HWDrill);
+                addOnButtonHWDrill.OnClick += AddOnButtonHWDrill_OnClick;
+                addOnButtonHWDrill.OnUpdate += AddOnButtonHWDrill_OnUpdate;
+            }
+
+            addOnComboCadTool = zAddinSite.CreateCommandHandler("CadTool", "CAD Tool", "CAD Tool", "CAD Tool", null, null);
+            izRibbonCadTool1 = ribbonBar.AddComboBox(addOnComboCadTool.ControlDescriptor, m_IcSolvatiaConfiguration.CADToolsWidth);
+            addOnComboCadTool.OnUpdate += AddOnComboCadTool_OnUpdate;
+            addOnComboCadTool.OnComboBoxSelectItem += AddOnComboCadTool_OnComboBoxSelectItem;
+        }
+
+        /// <summary>
+        /// Called by the host when it unloads the add-in: releases the commands.
+        /// </summary>
+        public void DeInitSelf()
+        {
+            addOnButtonPanelManager = null;
+            addOnButtonConvertToPanel = null;
+            addOnButtonLibrary = null;
+            addOnButtonApplyDrill = null;
+            addOnButtonRemoveDrill = null;
+            addOnButtonUpdatePatterns = null;
+            addOnButtonCamExport = null;
+            addOnButtonHWDrill = null;
+            addOnComboCadTool = null;
+            izRibbonCadTool1 = null;
+            zAddinSite = null;
+        }
+
+        private ZCommandHandler AddButton(IZRibbonBar ribbonBar, string name, string caption, System.Drawing.Bitmap image)
+        {
+            object picture = null;
+            try
+            {
+                picture = NativeMethods.ConvertImage.ImageToPictureDisp(image);
+            }
+            catch (Exception)
+            {
+                // Runtimes without AxHost cannot convert the picture: the button is made without it.
+            }
+
+            ZCommandHandler handler = zAddinSite.CreateCommandHandler(name, caption, caption, caption, picture, picture);
+            ribbonBar.AddButton2(handler.ControlDescriptor, true);
+            return handler;
+        }
+
         #region Properties
 
         public string AssemblyVersion
@@ -456,7 +535,7 @@ namespace IcSolvatia.Addin
 
                 foreach (IZElement izElement in izElementList)
                 {
-                    int nResult = Utilities.GetCadToolFromElementName(izElement.Name);
+                    string nResult = Utilities.GetCadToolFromElementName(izElement.Name);
                     string cadToolCAM = Utilities.GetCadToolFromComboList(bstrItem);
 
                     // Everything from the first '|' onward is cut off before a new tag is added,

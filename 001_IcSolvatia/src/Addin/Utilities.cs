@@ -1026,11 +1026,11 @@ namespace IcSolvatia.Addin
 
             IZBody izBody = ((IZPart)izPart).GetBody(true);
 
-            double[] bBox = izBody.GetBoundingBox();
+            double[] bBox = (double[])izBody.GetBoundingBox();
 
             // Because of a known bug in the IronCAD API GetBoundingBox we have to be absolutely sure the variable casting contains only double values.
             bBox = new double[6];
-            bBox = izBody.GetBoundingBox();
+            bBox = (double[])izBody.GetBoundingBox();
 
             // The bounding box is read as min X, Y, Z then max X, Y, Z, so each size is max minus
             // min.

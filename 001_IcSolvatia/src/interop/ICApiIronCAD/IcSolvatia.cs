@@ -7,9 +7,8 @@ namespace interop.ICApiIronCAD
     /// </summary>
     [System.Runtime.InteropServices.GuidAttribute("2C08D687-3532-4f9b-812D-A381306D53A1")]
     [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIUnknown)]
-    [System.Runtime.InteropServices.TypeIdentifierAttribute()]
     [System.Runtime.InteropServices.ComImport()]
-    public interface IZAddinServer
+    public partial interface IZAddinServer
     {
         /// <summary>
         /// Member order defines the vtable slots of this IUnknown interface; reordering or
@@ -27,9 +26,8 @@ namespace interop.ICApiIronCAD
     /// IZBaseApp Interface
     /// </summary>
     [System.Runtime.InteropServices.GuidAttribute("A5B9AF7D-228B-4ed1-BA42-D51318F7EA20")]
-    [System.Runtime.InteropServices.TypeIdentifierAttribute()]
     [System.Runtime.InteropServices.ComImport()]
-    public interface IZBaseApp
+    public partial interface IZBaseApp
     {
         /// <summary>
         /// Same DispId on property and accessors; the setter changes the active document in the
@@ -83,9 +81,8 @@ namespace interop.ICApiIronCAD
     /// IZBody Interface
     /// </summary>
     [System.Runtime.InteropServices.GuidAttribute("A22D1C80-96B5-45FD-9748-11B9DF96206D")]
-    [System.Runtime.InteropServices.TypeIdentifierAttribute()]
     [System.Runtime.InteropServices.ComImport()]
-    public interface IZBody
+    public partial interface IZBody
     {
         /// <summary>
         /// Returns a VARIANT; its content layout is defined by the host, not by this declaration.
@@ -101,9 +98,8 @@ namespace interop.ICApiIronCAD
     /// IZCustomPropMgr Interface
     /// </summary>
     [System.Runtime.InteropServices.GuidAttribute("2ABEB1AE-964D-4259-AF70-2BC3E8E0AAB0")]
-    [System.Runtime.InteropServices.TypeIdentifierAttribute()]
     [System.Runtime.InteropServices.ComImport()]
-    public interface IZCustomPropMgr
+    public partial interface IZCustomPropMgr
     {
         /// <summary>
         /// Index-based access pairs with Count; both return the name and value as a BSTR and
@@ -144,9 +140,8 @@ namespace interop.ICApiIronCAD
     /// IZDoc Interface
     /// </summary>
     [System.Runtime.InteropServices.GuidAttribute("408F2326-F171-443b-A9EF-4AB250A2B1A8")]
-    [System.Runtime.InteropServices.TypeIdentifierAttribute()]
     [System.Runtime.InteropServices.ComImport()]
-    public interface IZDoc
+    public partial interface IZDoc
     {
         [System.Runtime.InteropServices.DispIdAttribute(1)]
         eZDocType Type
@@ -170,6 +165,7 @@ namespace interop.ICApiIronCAD
     /// Values are fixed by the host and not sequential in declaration order; keep the numbers as
     /// they stand.
     /// </summary>
+#if DUPLICATE_HOST_ENUMS // the Z_* copies in interop.ICApiIronCAD.cs are the ones built
     public enum eZDocType
     {
         eZDocTypeMotionStudy = 8,
@@ -181,14 +177,14 @@ namespace interop.ICApiIronCAD
         eZDocTypeAnimation = 5,
         eZDocTypeTemp = 6
     }
+#endif
 
     /// <summary>
     /// IZElement Interface
     /// </summary>
     [System.Runtime.InteropServices.GuidAttribute("69EF5583-A26D-4913-A2F6-DBFF73E1B8A3")]
-    [System.Runtime.InteropServices.TypeIdentifierAttribute()]
     [System.Runtime.InteropServices.ComImport()]
-    public interface IZElement
+    public partial interface IZElement
     {
         [System.Runtime.InteropServices.DispIdAttribute(1)]
         eZElementType Type
@@ -288,6 +284,7 @@ namespace interop.ICApiIronCAD
     /// <summary>
     /// Numbers must match the host's values; declaration order does not matter, the numbers do.
     /// </summary>
+#if DUPLICATE_HOST_ENUMS // the Z_* copies in interop.ICApiIronCAD.cs are the ones built
     public enum eZElementType
     {
         eZElementTypeSketch = 13,
@@ -304,10 +301,12 @@ namespace interop.ICApiIronCAD
         eZElementTypeComponent = 3,
         eZElementTypeBody = 5
     }
+#endif
 
     /// <summary>
     /// Unknown is 1 and New is 0; do not assume zero means unknown.
     /// </summary>
+#if DUPLICATE_HOST_ENUMS // the Z_* copies in interop.ICApiIronCAD.cs are the ones built
     public enum eZOperationType
     {
         eZOperationTypeMerge = 5,
@@ -317,22 +316,24 @@ namespace interop.ICApiIronCAD
         eZOperationTypeNew = 0,
         eZOperationTypeUnknown = 1
     }
+#endif
 
+#if DUPLICATE_HOST_ENUMS // the Z_* copies in interop.ICApiIronCAD.cs are the ones built
     public enum eZElementState
     {
         eZElementStateSuppression = 0,
         eZElementStateDirty = 1,
         eZElementStateParentDirty = 2
     }
+#endif
 
 
     /// <summary>
     /// IZFeature Interface
     /// </summary>
     [System.Runtime.InteropServices.GuidAttribute("8A085025-34FB-45DA-877B-44FD550F0E94")]
-    [System.Runtime.InteropServices.TypeIdentifierAttribute()]
     [System.Runtime.InteropServices.ComImport()]
-    public interface IZFeature
+    public partial interface IZFeature
     {
         [System.Runtime.InteropServices.DispIdAttribute(3)]
         eZOperationType OperationType
@@ -352,9 +353,8 @@ namespace interop.ICApiIronCAD
     /// IZFrame Interface
     /// </summary>
     [System.Runtime.InteropServices.GuidAttribute("09AA588E-CEB9-45A6-B2C2-E91DBC950CBC")]
-    [System.Runtime.InteropServices.TypeIdentifierAttribute()]
     [System.Runtime.InteropServices.ComImport()]
-    public interface IZFrame
+    public partial interface IZFrame
     {
         /// <summary>
         /// Declared as a 64-bit long; convert it to IntPtr before wrapping it in WindowHandle.

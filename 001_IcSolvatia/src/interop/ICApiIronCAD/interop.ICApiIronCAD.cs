@@ -12,8 +12,7 @@ namespace interop.ICApiIronCAD
     /// </summary>
     [System.Runtime.InteropServices.Guid("F20F2411-05C4-4CA6-B2B4-5DB29531EDD7")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    [TypeIdentifier()]
-    public interface IZPart {
+    public partial interface IZPart {
         
         /// <summary>
         /// COM dispatches by DispId, not by name or by order in this file. A member may be renamed
@@ -61,8 +60,7 @@ namespace interop.ICApiIronCAD
 
     [System.Runtime.InteropServices.Guid("EEB2CA14-F3FE-429A-84FB-5A7FEEEA5A92")]
     [System.Runtime.InteropServices.ComImportAttribute()]
-    [TypeIdentifier()]
-    public interface IZPattern {
+    public partial interface IZPattern {
         
         /// <summary>
         /// The array holds the pattern's master shapes. Pass one of them to
@@ -115,7 +113,6 @@ namespace interop.ICApiIronCAD
     /// by the event interface's layout, so a changed parameter list or return type breaks the
     /// binding at runtime, not at compile time.
     /// </summary>
-    [TypeIdentifier("0C40AF17-BFB7-4746-B9E6-AE387A3FDDEF", "interop.ICApiIronCAD._IZCommandEvents_OnClickEventHandler")]
     public delegate void _IZCommandEvents_OnClickEventHandler();
 
     /// <summary>
@@ -123,10 +120,8 @@ namespace interop.ICApiIronCAD
     /// out parameter, every code path in a handler has to assign it. pos is the item's index in the
     /// combo box and bstrItem is its text.
     /// </summary>
-    [TypeIdentifier("0C40AF17-BFB7-4746-B9E6-AE387A3FDDEF", "interop.ICApiIronCAD._IZCommandEvents_OnComboBoxSelectItemEventHandler")]
     public delegate void _IZCommandEvents_OnComboBoxSelectItemEventHandler([System.Runtime.InteropServices.In] int pos, [System.Runtime.InteropServices.In] [System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.BStr)] string bstrItem, out bool pvbOverride);
 
-    [TypeIdentifier("0C40AF17-BFB7-4746-B9E6-AE387A3FDDEF", "interop.ICApiIronCAD._IZCommandEvents_OnUpdateEventHandler")]
     public delegate void _IZCommandEvents_OnUpdateEventHandler();
 
     /// <summary>
@@ -134,10 +129,12 @@ namespace interop.ICApiIronCAD
     /// reorder the members. Add new ones only with the host's own value, following
     /// Z_ELEMENT_SHEETMETAL_SKETCHBEND = 50.
     /// </summary>
-    [TypeIdentifier("0C40AF17-BFB7-4746-B9E6-AE387A3FDDEF", "interop.ICApiIronCAD.eZElementType")]
     public enum eZElementType {
         
         Z_ELEMENT_UNKNOWN = 0,
+        
+        /// <summary>The type of the scene's root, the parent of its top-level elements.</summary>
+        Z_ELEMENT_UNDEFINED = Z_ELEMENT_UNKNOWN,
         
         Z_ELEMENT_PART = 1,
         
@@ -245,7 +242,6 @@ namespace interop.ICApiIronCAD
     /// single high bit well above those values. A state may carry it combined with one of the
     /// others, so test it with a bitwise AND rather than with ==.
     /// </summary>
-    [TypeIdentifier("0C40AF17-BFB7-4746-B9E6-AE387A3FDDEF", "interop.ICApiIronCAD.eZElementState")]
     public enum eZElementState {
         
         Z_SUPPRESSED = 0,
@@ -261,7 +257,6 @@ namespace interop.ICApiIronCAD
         Z_LINKED = 268435456,
     }
     
-    [TypeIdentifier("0C40AF17-BFB7-4746-B9E6-AE387A3FDDEF", "interop.ICApiIronCAD.eZDocType")]
     public enum eZDocType {
         
         Z_DOC_UNKNOWN = 0,
@@ -275,7 +270,6 @@ namespace interop.ICApiIronCAD
     /// The values are distinct bits, so they can be ORed together. For example, Z_DIRTY_GRAPHICS |
     /// Z_DIRTY_GEOMETRY is 3.
     /// </summary>
-    [TypeIdentifier("0C40AF17-BFB7-4746-B9E6-AE387A3FDDEF", "interop.ICApiIronCAD.eZDirtyFlag")]
     public enum eZDirtyFlag {
 
         Z_DIRTY_GRAPHICS = 1,
@@ -288,7 +282,6 @@ namespace interop.ICApiIronCAD
     /// Z_INTERSECT 3, Z_TRIM 4 and Z_STITCH 5. Inserting a member in the middle would shift every
     /// value after it.
     /// </summary>
-    [TypeIdentifier("0C40AF17-BFB7-4746-B9E6-AE387A3FDDEF", "interop.ICApiIronCAD.eZOperationType")]
     public enum eZOperationType {
         
         Z_NONE = 0,
@@ -308,7 +301,6 @@ namespace interop.ICApiIronCAD
     /// Values run 0 to 9 in declaration order. For example, Z_PPT_CIRCULAR_NUMBER is 7 and
     /// Z_PPT_CIRCULAR_RADIUS is 9. Reordering the members changes what the host receives.
     /// </summary>
-    [TypeIdentifier("0C40AF17-BFB7-4746-B9E6-AE387A3FDDEF", "interop.ICApiIronCAD.eZPatternParamType")]
     public enum eZPatternParamType {
         
         Z_PPT_LINEAR_NUMBER = 0,
@@ -334,8 +326,7 @@ namespace interop.ICApiIronCAD
 
     [System.Runtime.InteropServices.Guid("98A2892F-85B1-4572-9D6C-E8C2596E312F")]
     [ComImport()]
-    [TypeIdentifier()]
-    public interface IZRibbonComboBox {
+    public partial interface IZRibbonComboBox {
         
         /// <summary>
         /// pos is the index the item is inserted at.
@@ -368,8 +359,7 @@ namespace interop.ICApiIronCAD
 
     [System.Runtime.InteropServices.Guid("C672176C-5685-4009-8B58-24CBFF5D4EF2")]
     [ComImport()]
-    [TypeIdentifier()]
-    public interface IZSizeBox {
+    public partial interface IZSizeBox {
 
         [System.Runtime.InteropServices.DispIdAttribute(1)]
         double Length {
@@ -407,8 +397,7 @@ namespace interop.ICApiIronCAD
 
     [System.Runtime.InteropServices.Guid("3EF4AD5F-BE10-4A79-868B-CCFFBB2405B8")]
     [ComImport()]
-    [TypeIdentifier()]
-    public interface IZSelectionMgr {
+    public partial interface IZSelectionMgr {
 
         /// <summary>
         /// The return is marshalled as a VARIANT and comes back as an object. Cast it to the array
@@ -422,8 +411,7 @@ namespace interop.ICApiIronCAD
 
     [System.Runtime.InteropServices.Guid("3845C6DA-89D6-43F7-8B10-4BE36E0E758B")]
     [ComImport()]
-    [TypeIdentifier()]
-    public interface IZSceneDoc {
+    public partial interface IZSceneDoc {
 
         /// <summary>
         /// Returns a VARIANT in the same way as GetSelectedElements. The count of the same children
@@ -478,8 +466,7 @@ namespace interop.ICApiIronCAD
 
     [System.Runtime.InteropServices.Guid("75DCDA23-5D9E-4D01-8049-2CFC7A1D40F9")]
     [ComImport()]
-    [TypeIdentifier()]
-    public interface IZSceneElement {
+    public partial interface IZSceneElement {
 
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         [System.Runtime.InteropServices.DispIdAttribute(5)]
