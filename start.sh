@@ -5,6 +5,7 @@ set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build Solution.sln -nologo -v q
+002_IxnoVio/data/setup-registry.sh
 mkdir -p /usr/share/CalroniaAddIn/IcSolvatia /tmp/SolvaTiaExport
 cp -n 001_IcSolvatia/config/{ConfigurationLocation,IcSolvatiaConfiguration,CadToolConfiguration}.xml /usr/share/CalroniaAddIn/IcSolvatia/
 scene=$(realpath "${1:-001_IcSolvatia/config/Scene.xml}")

@@ -4,14 +4,18 @@ set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build Solution.sln -nologo -v q
+002_IxnoVio/data/setup-registry.sh
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 tests=$(ls bin/*.Tests.dll)
 run() { if [ -n "$DISPLAY" ]; then "$@"; else xvfb-run -a "$@"; fi; }
 status=0
-run mono "$runner" $tests -noshadow -xml bin/TestResults.xml || status=$?
-python3 - <<'PY'
-import xml.etree.ElementTree as ET
-r = ET.parse("bin/TestResults.xml").getroot().findall("assembly")
+# One process per test assembly: Mono's WinForms does not survive a second one in the same process.
+for t in $tests; do
+    run mono "$runner" $t -noshadow -xml $t.xml || status=$?
+done
+python3 - $tests <<'PY'
+import sys, xml.etree.ElementTree as ET
+r = [a for t in sys.argv[1:] for a in ET.parse(t + ".xml").getroot().findall("assembly")]
 print("%d passed, %d failed" % (sum(int(a.get("passed")) for a in r), sum(int(a.get("failed")) + int(a.get("errors", 0)) for a in r)))
 PY
 exit $status

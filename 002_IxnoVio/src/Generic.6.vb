@@ -5,7 +5,7 @@ Imports IxnoVio.Utils
 Imports JalsarioMain
 Imports ICAOCommon
 Imports Infragistics.Win.UltraWinEditors
-Imports IronCADCOMInterop = interop.IronCAD_64.Interop.IronCADCOM
+Imports IronCADCOMInterop
 Imports interop
 Imports interop.ICApiIronCAD
 

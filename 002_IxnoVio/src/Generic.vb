@@ -449,7 +449,7 @@ Partial Public Class Generic
         End Set
     End Property
 
-    Public ReadOnly Property Cover(ByVal iID As Integer) As Cover
+    Default Public ReadOnly Property Cover(ByVal iID As Integer) As Cover
         Get
             ' iID must fall inside the current covers array, otherwise an IndexOutOfRangeException
             ' is raised. A slot can also be Nothing.

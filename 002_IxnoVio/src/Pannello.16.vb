@@ -7,7 +7,7 @@ Imports System.Runtime.InteropServices
 Imports interop.CX_ICAOCommon
 
 Imports interop.OIKEMAMAINLib
-Imports interop.IronCADCOMInterop
+Imports IronCADCOMInterop
 Imports interop.SPLITFITTINGCOMLib
 
 Partial Public Class Pannello

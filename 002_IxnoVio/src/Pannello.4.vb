@@ -300,7 +300,7 @@ Partial Public Class Pannello
         Dim objPart As Object = Nothing
 
         ' (1) cerca la configurazione e le assegna le informazioni contenute nella configurazione
-        If ApplyConfiguration(lIDConfig, Me) Then
+        If DataUtils.ApplyConfiguration(lIDConfig, Me) Then
             ' potrei aprire la maschera per chiedere i parametri mancanti
         End If
 
@@ -389,7 +389,7 @@ Partial Public Class Pannello
         Dim objPart As Object = Nothing
 
         ' (1) cerca la configurazione e le assegna le informazioni contenute nella configurazione
-        If ApplyConfiguration(lIDConfig, Me) Then
+        If DataUtils.ApplyConfiguration(lIDConfig, Me) Then
             ' potrei aprire la maschera per chiedere i parametri mancanti
         End If
 
@@ -430,7 +430,7 @@ Partial Public Class Pannello
         Dim objPart As Object = Nothing
 
         ' (1) cerca la configurazione e le assegna le informazioni contenute nella configurazione
-        If ApplyConfiguration(lIDConfig, Me) Then
+        If DataUtils.ApplyConfiguration(lIDConfig, Me) Then
             ' potrei aprire la maschera per chiedere i parametri mancanti
         End If
 
@@ -489,7 +489,7 @@ Partial Public Class Pannello
         Dim objPart As Object = Nothing
 
         ' (1) cerca la configurazione e le assegna le informazioni contenute nella configurazione
-        If ApplyConfiguration(lIDConfig, Me) Then
+        If DataUtils.ApplyConfiguration(lIDConfig, Me) Then
             ' potrei aprire la maschera per chiedere i parametri mancanti
         End If
 
@@ -553,7 +553,7 @@ Partial Public Class Pannello
         Dim objPart As Object = Nothing
 
         ' (1) cerca la configurazione e le assegna le informazioni contenute nella configurazione
-        If ApplyConfiguration(lIDConfig, Me) Then
+        If DataUtils.ApplyConfiguration(lIDConfig, Me) Then
             ' potrei aprire la maschera per chiedere i parametri mancanti
         End If
 
@@ -618,7 +618,7 @@ Partial Public Class Pannello
         Dim objPart As Object = Nothing
 
         ' (1) cerca la configurazione e le assegna le informazioni contenute nella configurazione
-        If ApplyConfiguration(lIDConfig, Me) Then
+        If DataUtils.ApplyConfiguration(lIDConfig, Me) Then
             ' potrei aprire la maschera per chiedere i parametri mancanti
         End If
 

@@ -6,6 +6,7 @@ Imports interop
 
 Partial Public Class Pannello
 
+#If False Then ' the same 35 fields are declared in Pannello.vb
 #Region "Porprietà del pannello memorizzate nell'oggetto NEAPartPanel.AttributeList"
     Private m_dblH As Double
     Private m_dblL As Double
@@ -56,6 +57,7 @@ Partial Public Class Pannello
 
     Private m_bCodeLock As Boolean
     Private m_bFeaturesSuppressed As Boolean
+#End If
 
     Public Sub UpdateBOMExpressions()
         Dim strRetValue As String

@@ -9,7 +9,7 @@ Imports Jalsario.Library.SharedTool.Models.Entities
 
 Imports ICApiIronCAD = interop.ICApiIronCAD
 Imports ICApiIronCADService = interop.ICApiIronCADService
-Imports IronCADCOMInterop = interop.IronCADCOMInterop
+Imports IronCADCOMInterop
 
 
 Partial Public Class Pannello

@@ -111,20 +111,40 @@ namespace IronCAD
     public class Frame : ZFrame
     {
         public long HWND { get; set; }
+        public string Title { get; set; } = "IronCAD";
+        public System.Drawing.Rectangle Bounds { get; set; } = new System.Drawing.Rectangle(0, 0, 1260, 760);
+
+        public void GetWindowRect(out int left, out int top, out int right, out int bottom)
+        {
+            left = Bounds.Left;
+            top = Bounds.Top;
+            right = Bounds.Right;
+            bottom = Bounds.Bottom;
+        }
     }
 
-    public class App : IZBaseApp
+    public partial class App : IZBaseApp
     {
         public readonly EnvironmentMgr Environments = new EnvironmentMgr();
         public readonly Frame MainFrame = new Frame();
         public readonly List<IZAddinServer> AddIns = new List<IZAddinServer>();
+
+        private IZDoc m_ActiveDoc;
 
         public App(SceneDoc doc)
         {
             ActiveDoc = doc;
         }
 
-        public IZDoc ActiveDoc { get; set; }
+        public IZDoc ActiveDoc
+        {
+            get => m_ActiveDoc;
+            set
+            {
+                m_ActiveDoc = value;
+                ((SceneDoc)value).App = this;
+            }
+        }
         public SceneDoc Scene => (SceneDoc)ActiveDoc;
         public ZFrame Frame => MainFrame;
         public ZEnvironmentMgr EnvironmentMgr => Environments;

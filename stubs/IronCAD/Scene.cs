@@ -29,7 +29,7 @@ namespace IronCAD
     }
 
     /// <summary>Custom properties of an element, in the order they were added.</summary>
-    public class CustomProperties : ZCustomPropMgr
+    public partial class CustomProperties : ZCustomPropMgr
     {
         public readonly List<KeyValuePair<string, object>> Items = new List<KeyValuePair<string, object>>();
 
@@ -72,7 +72,7 @@ namespace IronCAD
     }
 
     /// <summary>A box body: min corner at the part's position, sizes from the part.</summary>
-    public class Body : ZBody
+    public partial class Body : ZBody
     {
         private readonly Element m_Part;
 
@@ -81,18 +81,20 @@ namespace IronCAD
             m_Part = part;
         }
 
+        /// <summary>The world box around the corners of the part's shape.</summary>
         public object GetBoundingBox()
         {
-            double[] size = m_Part.BodySize;
-            double[] at = m_Part.Position;
-            return new[] { at[0], at[1], at[2], at[0] + size[0], at[1] + size[1], at[2] + size[2] };
+            Element shape = m_Part.BodyShape;
+            double[][] corners = Enumerable.Range(0, 8).Select(i => shape.ToWorld(new[]
+                { (i & 1) * shape.Size[0], ((i >> 1) & 1) * shape.Size[1], ((i >> 2) & 1) * shape.Size[2] })).ToArray();
+            return Enumerable.Range(0, 6).Select(i => i < 3 ? corners.Min(c => c[i]) : corners.Max(c => c[i - 3])).ToArray();
         }
     }
 
     /// <summary>
     /// One scene element of any kind; the interface a caller casts to picks its role.
     /// </summary>
-    public class Element : IZElement, IZPart, IZFeature, IZPattern, IZSizeBox, IZSceneElement
+    public partial class Element : IZElement, IZPart, IZFeature, IZPattern, IZSizeBox, IZSceneElement
     {
         private static int s_NextId = 1;
         public readonly List<Element> Children = new List<Element>();
@@ -112,6 +114,7 @@ namespace IronCAD
             Type = type;
             Name = name;
             Id = s_NextId++;
+            PartBody = new Body(this);
         }
 
         public eZElementType Type { get; set; }
@@ -125,15 +128,10 @@ namespace IronCAD
         public double Width { get => Size[1]; set => Size[1] = value; }
         public double Height { get => Size[2]; set => Size[2] = value; }
 
-        /// <summary>The box of a part: its first extrude's size, else its own.</summary>
-        public double[] BodySize
-        {
-            get
-            {
-                Element extrude = Children.FirstOrDefault();
-                return extrude != null && extrude.Type == eZElementType.Z_ELEMENT_FEATURE_EXTRUDE ? extrude.Size : Size;
-            }
-        }
+        /// <summary>The shape a part's box comes from: its first extrude or sweep, else the part itself.</summary>
+        public Element BodyShape => Children.FirstOrDefault(c => c.Type == eZElementType.Z_ELEMENT_FEATURE_EXTRUDE || c.Type == eZElementType.Z_ELEMENT_FEATURE_SWEEP) ?? this;
+
+        public double[] BodySize => BodyShape.Size;
 
         public Element Add(Element child)
         {
@@ -157,14 +155,20 @@ namespace IronCAD
         public IZElement GetParent() => Parent;
         public object GetChildren() => Children.Cast<object>().ToArray();
         public int GetChildrenCount() => Children.Count;
-        public IZElement GetFirstChild() => Children.FirstOrDefault();
+        public IZElement GetFirstChild()
+        {
+            m_NextChild = 1;
+            return Children.FirstOrDefault();
+        }
+
         public ZArray GetChildrenZArray() => new ZArrayList(Children);
         public void SetSuppressState(bool vbSuppressed) => Suppressed = vbSuppressed;
         public bool GetStateStatus(eZElementState eStateType) => eStateType == eZElementState.Z_SUPPRESSED ? Suppressed : eStateType == eZElementState.Z_VALID;
         public void SetDirtyFlag(eZDirtyFlag eDirtyFlag) => Doc?.Changed();
+        [System.Runtime.CompilerServices.IndexerName("CustomPropMgr")]
         public ZCustomPropMgr this[bool vbShared] => Properties;
         public void GetMaterialNameProperty(out string pbstrName) => pbstrName = Material;
-        public ZBody GetBody(bool vbForceLoad) => new Body(this);
+        public ZBody GetBody(bool vbForceLoad) => PartBody;
         public void Regenerate() => Doc?.Changed();
         public int GetInternallyLinkedElementsCount() => 1;
         public object GetInternallyLinkedElements() => new object[] { this };
@@ -198,7 +202,7 @@ namespace IronCAD
         public override string ToString() => Name;
     }
 
-    public class SelectionMgr : ZSelectionMgr
+    public partial class SelectionMgr : ZSelectionMgr
     {
         public readonly List<Element> Selected = new List<Element>();
 
@@ -206,9 +210,10 @@ namespace IronCAD
     }
 
     /// <summary>A scene document; its root element (type undefined) holds the top-level elements.</summary>
-    public class SceneDoc : IZSceneDoc, IZDoc
+    public partial class SceneDoc : IZSceneDoc, IZDoc
     {
         public readonly Element Root = new Element(eZElementType.Z_ELEMENT_UNDEFINED, string.Empty);
+        public App App;
         public readonly SelectionMgr Selection = new SelectionMgr();
         private int m_Next;
 
