@@ -1,5 +1,5 @@
 // Stand-in for ICAOCommon.ICMatrix4d (maker's helper library, not available here): a rigid 4x4
-// transform. Real math. Convention: points are columns, p' = M * p, translation in the last column.
+// transform. Real math; only the members the add-in calls. Convention: points are columns, p' = M * p, translation in the last column.
 // Angles are in DEGREES everywhere, as the Eye position component (triRotAngle) takes them
 // (GetAxisAndAngle's result goes straight into SetShapeRotation; callers pass 180 for a half turn).
 using System;
@@ -20,27 +20,12 @@ namespace ICAOCommon
             SetIdentity();
         }
 
-        public ICMatrix4d(ICMatrix4d other)
-        {
-            if (other == null) { SetIdentity(); return; }
-            Array.Copy(other.m, m, 16);
-        }
-
-        /// <summary>Element at row r, column c (0-based).</summary>
-        public double GetElement(int r, int c) => m[r, c];
-
-        public void SetElement(int r, int c, double value) { m[r, c] = value; }
-
-        public void SetIdentity()
+        internal void SetIdentity()
         {
             for (int r = 0; r < 4; r++)
                 for (int c = 0; c < 4; c++)
                     m[r, c] = r == c ? 1.0 : 0.0;
         }
-
-        public bool IsIdentity() => IsMatrixEqual(new ICMatrix4d());
-
-        public ICMatrix4d Clone() => new ICMatrix4d(this);
 
         // ---------------------------------------------------------------- translation
 
@@ -160,7 +145,7 @@ namespace ICAOCommon
         }
 
         /// <summary>Product this * mOther as a new matrix (mOther applied first).</summary>
-        public ICMatrix4d MultiplyByMatrix(ICMatrix4d mOther)
+        internal ICMatrix4d MultiplyByMatrix(ICMatrix4d mOther)
         {
             var res = new ICMatrix4d();
             Array.Copy(Multiply(m, mOther.m), res.m, 16);
@@ -177,16 +162,6 @@ namespace ICAOCommon
                 m[2, 0] * x + m[2, 1] * y + m[2, 2] * z + m[2, 3]);
         }
 
-        /// <summary>The direction turned by the rotation part only, as a new vector.</summary>
-        public ICVector4d MultiplyByVector(ICVector4d v)
-        {
-            double x = v.X, y = v.Y, z = v.Z;
-            return new ICVector4d(
-                m[0, 0] * x + m[0, 1] * y + m[0, 2] * z,
-                m[1, 0] * x + m[1, 1] * y + m[1, 2] * z,
-                m[2, 0] * x + m[2, 1] * y + m[2, 2] * z, 0.0);
-        }
-
         /// <summary>True when every element differs by no more than dTolerance.</summary>
         public bool IsMatrixEqual(ICMatrix4d mOther, double dTolerance = Tolerance)
         {
@@ -198,7 +173,7 @@ namespace ICAOCommon
         }
 
         /// <summary>Inverse of this rigid transform (rotation transposed, translation turned back).</summary>
-        public ICMatrix4d GetInverse()
+        internal ICMatrix4d GetInverse()
         {
             var res = new ICMatrix4d();
             for (int i = 0; i < 3; i++)
@@ -207,11 +182,6 @@ namespace ICAOCommon
             for (int i = 0; i < 3; i++)
                 res.m[i, 3] = -(res.m[i, 0] * m[0, 3] + res.m[i, 1] * m[1, 3] + res.m[i, 2] * m[2, 3]);
             return res;
-        }
-
-        public void Invert()
-        {
-            Array.Copy(GetInverse().m, m, 16);
         }
 
         public override string ToString()

@@ -1,6 +1,5 @@
 // Stand-in for ICAOCommon.ICVector4d (maker's helper library, not available here): a 3D point or
-// direction with a homogeneous W (1 for points). Real math; only what the add-in calls, and a few
-// obvious companions.
+// direction. Real math; only the members the add-in calls.
 using System;
 using System.Globalization;
 
@@ -25,24 +24,16 @@ namespace ICAOCommon
         public double X { get; set; }
         public double Y { get; set; }
         public double Z { get; set; }
-        public double W { get; set; } = 1.0;
-
         public ICVector4d() { }
 
-        public ICVector4d(double x, double y, double z)
+        internal ICVector4d(double x, double y, double z)
         {
             X = x; Y = y; Z = z;
         }
 
-        public ICVector4d(double x, double y, double z, double w)
-        {
-            X = x; Y = y; Z = z; W = w;
-        }
-
-        /// <summary>Sets X, Y, Z (W becomes 1).</summary>
         public void SetPosition(double x, double y, double z)
         {
-            X = x; Y = y; Z = z; W = 1.0;
+            X = x; Y = y; Z = z;
         }
 
         public void GetPosition(ref double x, ref double y, ref double z)
@@ -51,9 +42,7 @@ namespace ICAOCommon
         }
 
         /// <summary>Euclidean length of (X, Y, Z).</summary>
-        public double Length => Math.Sqrt(X * X + Y * Y + Z * Z);
-
-        public double GetLength() => Length;
+        internal double Length => Math.Sqrt(X * X + Y * Y + Z * Z);
 
         /// <summary>Scales to unit length. Returns False (and leaves the vector) when it has no length.</summary>
         public bool Normalize()
@@ -97,20 +86,6 @@ namespace ICAOCommon
             double dot = ax * bx + ay * by + az * bz;
             return dot > 0 ? ICColinearStatus.IC_VEC_COLINEAR_SAME : ICColinearStatus.IC_VEC_COLINEAR_OPPOSITE;
         }
-
-        public double DotProduct(ICVector4d other) => X * other.X + Y * other.Y + Z * other.Z;
-
-        public ICVector4d CrossProduct(ICVector4d other) =>
-            new ICVector4d(Y * other.Z - Z * other.Y, Z * other.X - X * other.Z, X * other.Y - Y * other.X, 0.0);
-
-        /// <summary>Distance between this point and another.</summary>
-        public double DistanceTo(ICVector4d other)
-        {
-            double dx = X - other.X, dy = Y - other.Y, dz = Z - other.Z;
-            return Math.Sqrt(dx * dx + dy * dy + dz * dz);
-        }
-
-        public ICVector4d Clone() => new ICVector4d(X, Y, Z, W);
 
         public override string ToString() =>
             string.Format(CultureInfo.InvariantCulture, "({0}, {1}, {2})", X, Y, Z);

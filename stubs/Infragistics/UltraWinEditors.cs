@@ -10,8 +10,13 @@ using Infragistics.Win;
 
 namespace Infragistics.Win.UltraWinEditors
 {
-    public class UltraComboEditor : ComboBox, ISupportInitialize, IValueListOwner
+    /// <summary>
+    /// A combo editor: a Control hosting a WinForms ComboBox (so that its own Items, a list of
+    /// ValueListItems, does not clash with ComboBox.Items, also for late-bound callers).
+    /// </summary>
+    public class UltraComboEditor : Control, ISupportInitialize, IValueListOwner
     {
+        private readonly InnerComboBox m_combo;
         private readonly ValueListItemsCollection m_items = new ValueListItemsCollection();
         private Infragistics.Win.DropDownStyle m_dropDownStyle = Infragistics.Win.DropDownStyle.Default;
         private Infragistics.Win.Appearance m_appearance;
@@ -24,23 +29,60 @@ namespace Infragistics.Win.UltraWinEditors
         public UltraComboEditor()
         {
             m_items.Owner = this;
-            base.DropDownStyle = ComboBoxStyle.DropDown;
-            base.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.None;
+            m_combo = new InnerComboBox(this)
+            {
+                Dock = DockStyle.Top,
+                DropDownStyle = ComboBoxStyle.DropDown,
+                IntegralHeight = false,
+            };
+            SetStyle(ControlStyles.Selectable, true);
+            SetStyle(ControlStyles.SupportsTransparentBackColor, true);
+            Controls.Add(m_combo);
+            m_combo.SelectedIndexChanged += OnInnerSelectedIndexChanged;
+            m_combo.TextChanged += OnInnerTextChanged;
+            m_combo.DropDown += OnInnerDropDown;
+            m_combo.DropDownClosed += OnInnerDropDownClosed;
+            m_combo.KeyDown += (s, e) => OnKeyDown(e);
+            m_combo.KeyUp += (s, e) => OnKeyUp(e);
+            m_combo.KeyPress += (s, e) => { if (ReadOnly) e.Handled = true; else OnKeyPress(e); };
+            m_combo.Click += (s, e) => OnClick(e);
+            m_combo.DoubleClick += (s, e) => OnDoubleClick(e);
+            m_combo.MouseDown += (s, e) => OnMouseDown(e);
+            m_combo.MouseUp += (s, e) => OnMouseUp(e);
+            m_combo.SizeChanged += (s, e) => FitHeight();
+            Size = new Size(144, m_combo.Height);
         }
+
+        /// <summary>The hosted WinForms ComboBox.</summary>
+        [Browsable(false)]
+        public ComboBox ComboBox => m_combo;
 
         // ------------------------------------------------------------ items and value
 
-        /// <summary>The list: ValueListItems (DataValue / DisplayText).</summary>
+        /// <summary>The list: ValueListItems (DataValue kept, DisplayText shown).</summary>
         [DesignerSerializationVisibility(DesignerSerializationVisibility.Content)]
-        public new ValueListItemsCollection Items => m_items;
+        public ValueListItemsCollection Items => m_items;
+
+        /// <summary>Position of the selected item (-1: none).</summary>
+        [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
+        public int SelectedIndex
+        {
+            get => m_combo.SelectedIndex;
+            set
+            {
+                if (value < -1 || value >= m_items.Count) throw new ArgumentOutOfRangeException(nameof(value));
+                m_combo.SelectedIndex = value;
+                if (value < 0 && m_dropDownStyle == Infragistics.Win.DropDownStyle.DropDownList) m_combo.Text = "";
+            }
+        }
 
         /// <summary>The selected item (Nothing when none).</summary>
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
-        public new ValueListItem SelectedItem
+        public ValueListItem SelectedItem
         {
             get
             {
-                int i = base.SelectedIndex;
+                int i = m_combo.SelectedIndex;
                 return i >= 0 && i < m_items.Count ? m_items[i] : null;
             }
             set => SelectedIndex = value == null ? -1 : m_items.IndexOf(value);
@@ -59,13 +101,14 @@ namespace Infragistics.Win.UltraWinEditors
             {
                 ValueListItem item = SelectedItem;
                 if (item != null) return item.DataValue;
-                string text = base.Text;
+                string text = m_combo.Text;
                 return string.IsNullOrEmpty(text) ? null : text;
             }
             set
             {
-                int i = value == null || value is DBNull ? -1 : m_items.IndexOfDataValue(value);
-                if (i < 0 && value != null && !(value is DBNull)) i = FindStringExact(Convert.ToString(value));
+                bool isNull = value == null || value is DBNull;
+                int i = isNull ? -1 : m_items.IndexOfDataValue(value);
+                if (i < 0 && !isNull) i = FindStringExact(Convert.ToString(value));
                 if (i >= 0)
                 {
                     SelectedIndex = i;
@@ -73,8 +116,7 @@ namespace Infragistics.Win.UltraWinEditors
                 else
                 {
                     SelectedIndex = -1;
-                    if (m_dropDownStyle != Infragistics.Win.DropDownStyle.DropDownList)
-                        base.Text = value == null || value is DBNull ? "" : Convert.ToString(value);
+                    m_combo.Text = isNull || m_dropDownStyle == Infragistics.Win.DropDownStyle.DropDownList ? "" : Convert.ToString(value);
                 }
                 CheckValueChanged();
             }
@@ -83,30 +125,65 @@ namespace Infragistics.Win.UltraWinEditors
         /// <summary>Text shown. With DropDownList, setting it selects the item with that display text.</summary>
         public override string Text
         {
-            get => base.Text;
+            get => m_combo?.Text ?? base.Text;
             set
             {
-                if (m_dropDownStyle == Infragistics.Win.DropDownStyle.DropDownList && m_items.Count > 0)
+                if (m_combo == null) { base.Text = value; return; }
+                if (m_dropDownStyle == Infragistics.Win.DropDownStyle.DropDownList)
                 {
                     int i = string.IsNullOrEmpty(value) ? -1 : FindStringExact(value);
                     SelectedIndex = i;
-                    if (i < 0) base.Text = "";
                 }
                 else
                 {
-                    base.Text = value;
+                    m_combo.Text = value;
                 }
             }
         }
 
+        /// <summary>Index of the item whose display text is exactly s (any case), -1 when none.</summary>
+        public int FindStringExact(string s) => FindStringExact(s, -1);
+
+        public int FindStringExact(string s, int startIndex)
+        {
+            if (s == null) return -1;
+            for (int i = startIndex + 1; i < m_items.Count; i++)
+                if (string.Equals(m_items[i].DisplayText, s, StringComparison.CurrentCultureIgnoreCase)) return i;
+            return -1;
+        }
+
+        /// <summary>Index of the first item whose display text starts with s (any case), -1 when none.</summary>
+        public int FindString(string s) => FindString(s, -1);
+
+        public int FindString(string s, int startIndex)
+        {
+            if (s == null) return -1;
+            for (int i = startIndex + 1; i < m_items.Count; i++)
+                if (m_items[i].DisplayText.StartsWith(s, StringComparison.CurrentCultureIgnoreCase)) return i;
+            return -1;
+        }
+
+        /// <summary>Item whose DataValue equals the value, or Nothing.</summary>
+        public ValueListItem FindByDataValue(object dataValue)
+        {
+            int i = m_items.IndexOfDataValue(dataValue);
+            return i >= 0 ? m_items[i] : null;
+        }
+
+        public bool IsItemInList() => SelectedIndex >= 0;
+
+        public bool IsItemInList(string text) => FindStringExact(text) >= 0;
+
+        public bool HasItems => m_items.Count > 0;
+
         /// <summary>DropDown (text can be typed) or DropDownList (pick only).</summary>
-        public new Infragistics.Win.DropDownStyle DropDownStyle
+        public Infragistics.Win.DropDownStyle DropDownStyle
         {
             get => m_dropDownStyle;
             set
             {
                 m_dropDownStyle = value;
-                base.DropDownStyle = value == Infragistics.Win.DropDownStyle.DropDownList ? ComboBoxStyle.DropDownList : ComboBoxStyle.DropDown;
+                m_combo.DropDownStyle = value == Infragistics.Win.DropDownStyle.DropDownList ? ComboBoxStyle.DropDownList : ComboBoxStyle.DropDown;
             }
         }
 
@@ -116,30 +193,59 @@ namespace Infragistics.Win.UltraWinEditors
             set => m_items.SortStyle = value;
         }
 
-        /// <summary>True: only list items are accepted (typed text not in the list is undone on leaving).</summary>
+        /// <summary>True: only list items are accepted (typed text not in the list raises ItemNotInList on leaving).</summary>
         public bool LimitToList { get; set; }
 
-        public new Infragistics.Win.AutoCompleteMode AutoCompleteMode { get; set; }
+        public Infragistics.Win.AutoCompleteMode AutoCompleteMode { get; set; }
 
         public AutoSuggestFilterMode AutoSuggestFilterMode { get; set; }
+
+        public int MaxDropDownItems
+        {
+            get => m_combo.MaxDropDownItems;
+            set => m_combo.MaxDropDownItems = Math.Max(1, Math.Min(100, value));
+        }
+
+        public int DropDownWidth
+        {
+            get => m_combo.DropDownWidth;
+            set => m_combo.DropDownWidth = value;
+        }
+
+        /// <summary>True while the list is open; setting it opens/closes the list.</summary>
+        [Browsable(false)]
+        public bool DroppedDown
+        {
+            get => m_combo.DroppedDown;
+            set => m_combo.DroppedDown = value;
+        }
+
+        public bool IsDroppedDown => m_combo.DroppedDown;
+
+        public int SelectionStart
+        {
+            get => m_combo.SelectionStart;
+            set => m_combo.SelectionStart = value;
+        }
+
+        public int SelectionLength
+        {
+            get => m_combo.SelectionLength;
+            set => m_combo.SelectionLength = value;
+        }
+
+        public string SelectedText
+        {
+            get => m_combo.SelectedText;
+            set => m_combo.SelectedText = value;
+        }
+
+        public void SelectAll() => m_combo.SelectAll();
 
         /// <summary>Text shown when nothing is entered (kept; not drawn).</summary>
         public string NullText { get; set; } = "";
 
         public bool ReadOnly { get; set; }
-
-        public bool HasItems => m_items.Count > 0;
-
-        public bool IsItemInList() => SelectedIndex >= 0;
-
-        public bool IsItemInList(string text) => FindStringExact(text) >= 0;
-
-        /// <summary>Item whose DataValue equals the value, or Nothing.</summary>
-        public ValueListItem FindByDataValue(object dataValue)
-        {
-            int i = m_items.IndexOfDataValue(dataValue);
-            return i >= 0 ? m_items[i] : null;
-        }
 
         // ------------------------------------------------------------ look
 
@@ -188,6 +294,9 @@ namespace Infragistics.Win.UltraWinEditors
         /// <summary>Another item was selected.</summary>
         public event EventHandler SelectionChanged;
 
+        /// <summary>Same moment as SelectionChanged (for code written against ComboBox).</summary>
+        public event EventHandler SelectedIndexChanged;
+
         public event CancelEventHandler BeforeDropDown;
         public event EventHandler AfterDropDown;
         public event EventHandler AfterCloseUp;
@@ -197,47 +306,44 @@ namespace Infragistics.Win.UltraWinEditors
 
         protected virtual void OnValueChanged(EventArgs e) => ValueChanged?.Invoke(this, e);
 
-        protected virtual void OnSelectionChanged(EventArgs e) => SelectionChanged?.Invoke(this, e);
-
-        protected override void OnSelectedIndexChanged(EventArgs e)
+        protected virtual void OnSelectionChanged(EventArgs e)
         {
-            base.OnSelectedIndexChanged(e);
+            SelectionChanged?.Invoke(this, e);
+            SelectedIndexChanged?.Invoke(this, e);
+        }
+
+        private void OnInnerSelectedIndexChanged(object sender, EventArgs e)
+        {
             if (m_syncing > 0) return;
-            if (base.SelectedIndex != m_lastIndex)
+            if (m_combo.SelectedIndex != m_lastIndex)
             {
-                m_lastIndex = base.SelectedIndex;
-                OnSelectionChanged(EventArgs.Empty);
+                m_lastIndex = m_combo.SelectedIndex;
+                if (m_initCount == 0) OnSelectionChanged(EventArgs.Empty);
             }
             CheckValueChanged();
         }
 
-        protected override void OnTextChanged(EventArgs e)
+        private void OnInnerTextChanged(object sender, EventArgs e)
         {
-            base.OnTextChanged(e);
             if (m_syncing > 0) return;
+            OnTextChanged(e);
             CheckValueChanged();
         }
 
-        protected override void OnDropDown(EventArgs e)
+        private void OnInnerDropDown(object sender, EventArgs e)
         {
-            var ce = new CancelEventArgs();
-            BeforeDropDown?.Invoke(this, ce);
-            base.OnDropDown(e);
+            BeforeDropDown?.Invoke(this, new CancelEventArgs());
             AfterDropDown?.Invoke(this, EventArgs.Empty);
         }
 
-        protected override void OnDropDownClosed(EventArgs e)
-        {
-            base.OnDropDownClosed(e);
-            AfterCloseUp?.Invoke(this, EventArgs.Empty);
-        }
+        private void OnInnerDropDownClosed(object sender, EventArgs e) => AfterCloseUp?.Invoke(this, EventArgs.Empty);
 
         protected override void OnValidating(CancelEventArgs e)
         {
             if (LimitToList && m_dropDownStyle != Infragistics.Win.DropDownStyle.DropDownList &&
-                !string.IsNullOrEmpty(base.Text) && base.SelectedIndex < 0)
+                !string.IsNullOrEmpty(m_combo.Text) && m_combo.SelectedIndex < 0)
             {
-                int i = FindStringExact(base.Text);
+                int i = FindStringExact(m_combo.Text);
                 if (i >= 0)
                 {
                     SelectedIndex = i;
@@ -252,12 +358,6 @@ namespace Infragistics.Win.UltraWinEditors
             base.OnValidating(e);
         }
 
-        protected override void OnKeyPress(KeyPressEventArgs e)
-        {
-            if (ReadOnly) { e.Handled = true; return; }
-            base.OnKeyPress(e);
-        }
-
         private void CheckValueChanged()
         {
             if (m_initCount > 0) return;
@@ -265,6 +365,43 @@ namespace Infragistics.Win.UltraWinEditors
             if (ValueListItemsCollection.ValuesEqual(v, m_lastValue)) return;
             m_lastValue = v;
             OnValueChanged(EventArgs.Empty);
+        }
+
+        // ------------------------------------------------------------ the host control
+
+        protected override void OnGotFocus(EventArgs e)
+        {
+            base.OnGotFocus(e);
+            if (m_combo.CanFocus) m_combo.Focus();
+        }
+
+        protected override void OnBackColorChanged(EventArgs e)
+        {
+            base.OnBackColorChanged(e);
+            if (BackColor.A == 255) m_combo.BackColor = BackColor;
+        }
+
+        protected override void OnForeColorChanged(EventArgs e)
+        {
+            base.OnForeColorChanged(e);
+            m_combo.ForeColor = ForeColor;
+        }
+
+        protected override void OnContextMenuStripChanged(EventArgs e)
+        {
+            base.OnContextMenuStripChanged(e);
+            m_combo.ContextMenuStrip = ContextMenuStrip;
+        }
+
+        protected override void OnSizeChanged(EventArgs e)
+        {
+            base.OnSizeChanged(e);
+            FitHeight();
+        }
+
+        private void FitHeight()
+        {
+            if (m_combo != null && Height != m_combo.Height && m_combo.Height > 0) Height = m_combo.Height;
         }
 
         // ------------------------------------------------------------ ISupportInitialize
@@ -277,7 +414,7 @@ namespace Infragistics.Win.UltraWinEditors
             if (m_initCount == 0)
             {
                 m_lastValue = Value;
-                m_lastIndex = base.SelectedIndex;
+                m_lastIndex = m_combo.SelectedIndex;
                 UpdateDrawMode();
             }
         }
@@ -286,47 +423,46 @@ namespace Infragistics.Win.UltraWinEditors
 
         void IValueListOwner.ItemsInserted(int index, ValueListItem item)
         {
-            base.Items.Insert(index, item);
+            m_combo.Items.Insert(index, item);
             if (item.HasAppearance && item.Appearance.Image != null) UpdateDrawMode();
         }
 
         void IValueListOwner.ItemsRemoved(int index)
         {
-            base.Items.RemoveAt(index);
+            m_combo.Items.RemoveAt(index);
         }
 
         void IValueListOwner.ItemsCleared()
         {
-            base.Items.Clear();
-            if (m_dropDownStyle == Infragistics.Win.DropDownStyle.DropDownList) base.Text = "";
+            m_combo.Items.Clear();
+            if (m_dropDownStyle == Infragistics.Win.DropDownStyle.DropDownList) m_combo.Text = "";
         }
 
         void IValueListOwner.ItemsReordered()
         {
-            ValueListItem selected = base.SelectedItem as ValueListItem;
+            var selected = m_combo.SelectedItem as ValueListItem;
             m_syncing++;
             try
             {
-                BeginUpdate();
-                base.Items.Clear();
-                foreach (ValueListItem item in m_items) base.Items.Add(item);
-                EndUpdate();
-                if (selected != null) base.SelectedIndex = m_items.IndexOf(selected);
+                m_combo.BeginUpdate();
+                m_combo.Items.Clear();
+                foreach (ValueListItem item in m_items) m_combo.Items.Add(item);
+                m_combo.EndUpdate();
+                if (selected != null) m_combo.SelectedIndex = m_items.IndexOf(selected);
             }
             finally { m_syncing--; }
-            m_lastIndex = base.SelectedIndex;
+            m_lastIndex = m_combo.SelectedIndex;
         }
 
         void IValueListOwner.ItemChanged(int index)
         {
-            // Re-insert so the ComboBox shows the new text.
+            // Put the item back so the ComboBox shows its new text.
             m_syncing++;
             try
             {
-                bool wasSelected = base.SelectedIndex == index;
-                ValueListItem item = m_items[index];
-                base.Items[index] = item;
-                if (wasSelected) base.SelectedIndex = index;
+                bool wasSelected = m_combo.SelectedIndex == index;
+                m_combo.Items[index] = m_items[index];
+                if (wasSelected) m_combo.SelectedIndex = index;
             }
             finally { m_syncing--; }
             UpdateDrawMode();
@@ -348,7 +484,7 @@ namespace Infragistics.Win.UltraWinEditors
             if (!m_appearance.ForeColor.IsEmpty) ForeColor = m_appearance.ForeColor;
         }
 
-        private Image ItemImage(int index)
+        internal Image ItemImage(int index)
         {
             if (index >= 0 && index < m_items.Count)
             {
@@ -374,32 +510,40 @@ namespace Infragistics.Win.UltraWinEditors
         {
             if (m_initCount > 0) return;
             DrawMode want = AnyImage() ? DrawMode.OwnerDrawFixed : DrawMode.Normal;
-            if (DrawMode != want) DrawMode = want;
+            if (m_combo.DrawMode != want) m_combo.DrawMode = want;
         }
 
-        protected override void OnDrawItem(DrawItemEventArgs e)
+        /// <summary>The hosted ComboBox; draws item images when the list has any.</summary>
+        private sealed class InnerComboBox : ComboBox
         {
-            if (DrawMode == DrawMode.Normal) { base.OnDrawItem(e); return; }
-            e.DrawBackground();
-            Rectangle r = e.Bounds;
-            int x = r.Left + 2;
-            Image img = ItemImage(e.Index);
-            if (img != null)
+            private readonly UltraComboEditor m_owner;
+
+            public InnerComboBox(UltraComboEditor owner) { m_owner = owner; }
+
+            protected override void OnDrawItem(DrawItemEventArgs e)
             {
-                int h = Math.Max(1, r.Height - 2);
-                int w = img.Height > 0 ? Math.Max(1, img.Width * h / img.Height) : h;
-                if (img.Height <= h) { w = img.Width; h = img.Height; }
-                try { e.Graphics.DrawImage(img, new Rectangle(x, r.Top + (r.Height - h) / 2, w, h)); } catch (Exception) { }
-                x += w + 3;
+                if (DrawMode == DrawMode.Normal) { base.OnDrawItem(e); return; }
+                e.DrawBackground();
+                Rectangle r = e.Bounds;
+                int x = r.Left + 2;
+                Image img = m_owner.ItemImage(e.Index);
+                if (img != null)
+                {
+                    int h = Math.Max(1, r.Height - 2);
+                    int w = img.Height > 0 ? Math.Max(1, img.Width * h / img.Height) : h;
+                    if (img.Height <= h) { w = img.Width; h = img.Height; }
+                    try { e.Graphics.DrawImage(img, new Rectangle(x, r.Top + (r.Height - h) / 2, w, h)); } catch (Exception) { }
+                    x += w + 3;
+                }
+                if (e.Index >= 0 && e.Index < m_owner.m_items.Count)
+                {
+                    string text = m_owner.m_items[e.Index].DisplayText;
+                    TextRenderer.DrawText(e.Graphics, text, e.Font ?? Font, new Rectangle(x, r.Top, Math.Max(0, r.Right - x), r.Height),
+                        (e.State & DrawItemState.Selected) != 0 ? SystemColors.HighlightText : ForeColor,
+                        TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.EndEllipsis | TextFormatFlags.NoPrefix);
+                }
+                e.DrawFocusRectangle();
             }
-            if (e.Index >= 0 && e.Index < m_items.Count)
-            {
-                string text = m_items[e.Index].DisplayText;
-                TextRenderer.DrawText(e.Graphics, text, e.Font ?? Font, new Rectangle(x, r.Top, Math.Max(0, r.Right - x), r.Height),
-                    (e.State & DrawItemState.Selected) != 0 ? SystemColors.HighlightText : ForeColor,
-                    TextFormatFlags.VerticalCenter | TextFormatFlags.Left | TextFormatFlags.EndEllipsis | TextFormatFlags.NoPrefix);
-            }
-            e.DrawFocusRectangle();
         }
     }
 

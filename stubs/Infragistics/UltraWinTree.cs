@@ -1,6 +1,8 @@
 // Stand-in for Infragistics.Win.UltraWinTree (commercial UI library, not available here): UltraTree
-// is a WinForms TreeView whose nodes are UltraTreeNodes (keyed Nodes collections, LeftImages,
-// Expanded, Selected, Override), with Infragistics-style SelectedNodes / ActiveNode and events.
+// is a Control hosting a WinForms TreeView; its nodes are UltraTreeNodes (own object model: keyed
+// Nodes collections, LeftImages, Expanded, Selected, Visible, Override), each shown by a TreeNode of
+// the hosted TreeView, with Infragistics-style SelectedNodes / ActiveNode and events. (Hosting rather
+// than deriving keeps Nodes free of TreeView.Nodes, so late-bound Nodes(i) works too.)
 // LeftImages are shown as the node image (several images: the first, with the others drawn small
 // in its corner).
 using System;
@@ -100,7 +102,8 @@ namespace Infragistics.Win.UltraWinTree
         {
             if (m_fixed != null) return m_fixed;
             var list = new List<UltraTreeNode>(1);
-            if (m_tree.SelectedNode is UltraTreeNode n) list.Add(n);
+            UltraTreeNode n = m_tree.ActiveNode;
+            if (n != null) list.Add(n);
             return list;
         }
 
@@ -112,7 +115,7 @@ namespace Infragistics.Win.UltraWinTree
         public void Add(UltraTreeNode node)
         {
             if (m_fixed != null) { m_fixed.Add(node); return; }
-            m_tree.SelectedNode = node;
+            m_tree.ActiveNode = node;
         }
 
         public void AddRange(UltraTreeNode[] nodes)
@@ -124,14 +127,14 @@ namespace Infragistics.Win.UltraWinTree
         public void Remove(UltraTreeNode node)
         {
             if (m_fixed != null) { m_fixed.Remove(node); return; }
-            if (m_tree.SelectedNode == node) m_tree.SelectedNode = null;
+            if (m_tree.ActiveNode == node) m_tree.ActiveNode = null;
         }
 
         /// <summary>Unselects all.</summary>
         public void Clear()
         {
             if (m_fixed != null) { m_fixed.Clear(); return; }
-            m_tree.SelectedNode = null;
+            m_tree.ActiveNode = null;
         }
 
         public bool Contains(UltraTreeNode node) => Current().Contains(node);
@@ -146,13 +149,12 @@ namespace Infragistics.Win.UltraWinTree
     /// <summary>Child nodes of a tree or node, by position or key.</summary>
     public class TreeNodesCollection : IEnumerable<UltraTreeNode>, IEnumerable
     {
-        private readonly TreeNodeCollection m_base;
+        private readonly List<UltraTreeNode> m_list = new List<UltraTreeNode>();
         private readonly UltraTreeNode m_parentNode;
         private readonly UltraTree m_tree;
 
-        internal TreeNodesCollection(TreeNodeCollection baseNodes, UltraTreeNode parentNode, UltraTree tree)
+        internal TreeNodesCollection(UltraTreeNode parentNode, UltraTree tree)
         {
-            m_base = baseNodes;
             m_parentNode = parentNode;
             m_tree = tree;
         }
@@ -163,9 +165,9 @@ namespace Infragistics.Win.UltraWinTree
         /// <summary>The tree (Nothing while the owning node is in no tree).</summary>
         public UltraTree Control => m_tree ?? m_parentNode?.Control;
 
-        public int Count => m_base.Count;
+        public int Count => m_list.Count;
 
-        public UltraTreeNode this[int index] => m_base[index] as UltraTreeNode;
+        public UltraTreeNode this[int index] => m_list[index];
 
         /// <summary>The node with that key (Nothing when none).</summary>
         public UltraTreeNode this[string key]
@@ -173,7 +175,7 @@ namespace Infragistics.Win.UltraWinTree
             get
             {
                 int i = IndexOf(key);
-                return i >= 0 ? this[i] : null;
+                return i >= 0 ? m_list[i] : null;
             }
         }
 
@@ -189,12 +191,14 @@ namespace Infragistics.Win.UltraWinTree
             return node;
         }
 
-        public void Add(UltraTreeNode node) => Insert(m_base.Count, node);
+        public void Add(UltraTreeNode node) => Insert(m_list.Count, node);
 
         public void AddRange(UltraTreeNode[] nodes)
         {
             if (nodes == null) return;
-            foreach (UltraTreeNode n in nodes) Add(n);
+            Control?.BeginUpdate();
+            try { foreach (UltraTreeNode n in nodes) Add(n); }
+            finally { Control?.EndUpdate(); }
         }
 
         public UltraTreeNode Insert(int index, string key, string text)
@@ -209,80 +213,132 @@ namespace Infragistics.Win.UltraWinTree
             if (node == null) throw new ArgumentNullException(nameof(node));
             if (!string.IsNullOrEmpty(node.Key) && Exists(node.Key))
                 throw new ArgumentException("Key already exists: " + node.Key);
-            if (node.TreeView != null || node.Parent != null) node.Remove();
-            m_base.Insert(Math.Max(0, Math.Min(index, m_base.Count)), node);
-            node.RefreshImagesDeep();
+            for (UltraTreeNode p = m_parentNode; p != null; p = p.Parent)
+                if (p == node) throw new ArgumentException("A node cannot be added below itself.");
+            node.Owner?.Remove(node);
+            m_list.Insert(Math.Max(0, Math.Min(index, m_list.Count)), node);
+            node.Owner = this;
+            node.ParentInternal = m_parentNode;
+            if (IsShown) node.AttachDeep();
         }
 
         public void Remove(UltraTreeNode node)
         {
-            if (node != null && m_base.Contains(node)) m_base.Remove(node);
+            int i = m_list.IndexOf(node);
+            if (i >= 0) RemoveAt(i);
         }
 
-        public void RemoveAt(int index) => m_base.RemoveAt(index);
+        public void RemoveAt(int index)
+        {
+            UltraTreeNode node = m_list[index];
+            node.DetachDeep();
+            m_list.RemoveAt(index);
+            node.Owner = null;
+            node.ParentInternal = null;
+        }
 
-        public void Clear() => m_base.Clear();
+        public void Clear()
+        {
+            Control?.BeginUpdate();
+            try { while (m_list.Count > 0) RemoveAt(m_list.Count - 1); }
+            finally { Control?.EndUpdate(); }
+        }
 
         /// <summary>Position of the node with that key, -1 when none.</summary>
         public int IndexOf(string key)
         {
             if (key == null) return -1;
-            for (int i = 0; i < m_base.Count; i++)
-                if (string.Equals(m_base[i].Name, key, StringComparison.Ordinal)) return i;
+            for (int i = 0; i < m_list.Count; i++)
+                if (string.Equals(m_list[i].Key, key, StringComparison.Ordinal)) return i;
             return -1;
         }
 
-        public int IndexOf(UltraTreeNode node) => node == null ? -1 : m_base.IndexOf(node);
+        public int IndexOf(UltraTreeNode node) => m_list.IndexOf(node);
 
         public bool Exists(string key) => IndexOf(key) >= 0;
 
-        public bool Contains(UltraTreeNode node) => node != null && m_base.Contains(node);
+        public bool Contains(UltraTreeNode node) => m_list.Contains(node);
 
-        public UltraTreeNode[] All
+        public UltraTreeNode[] All => m_list.ToArray();
+
+        public IEnumerator<UltraTreeNode> GetEnumerator() => m_list.GetEnumerator();
+
+        IEnumerator IEnumerable.GetEnumerator() => m_list.GetEnumerator();
+
+        /// <summary>True when the collection's nodes are shown in a tree (root, or below a shown node).</summary>
+        internal bool IsShown => m_tree != null || (m_parentNode != null && m_parentNode.ShownNode != null);
+
+        /// <summary>Where the shown TreeNodes of this collection live.</summary>
+        internal TreeNodeCollection ShownCollection => m_tree != null ? m_tree.TreeViewInternal.Nodes : m_parentNode?.ShownNode?.Nodes;
+
+        /// <summary>Position among the shown siblings for the node.</summary>
+        internal int ShownIndex(UltraTreeNode node)
         {
-            get
+            int n = 0;
+            foreach (UltraTreeNode s in m_list)
             {
-                var list = new List<UltraTreeNode>();
-                foreach (UltraTreeNode n in this) list.Add(n);
-                return list.ToArray();
+                if (s == node) return n;
+                if (s.ShownNode != null) n++;
             }
+            return n;
         }
-
-        public IEnumerator<UltraTreeNode> GetEnumerator()
-        {
-            foreach (TreeNode n in m_base)
-                if (n is UltraTreeNode u) yield return u;
-        }
-
-        IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
     }
 
-    public class UltraTreeNode : TreeNode
+    /// <summary>A node of an UltraTree (key, text, child nodes, images).</summary>
+    public class UltraTreeNode
     {
+        private string m_key = "";
+        private string m_text = "";
         private TreeNodesCollection m_nodes;
         private ImagesCollection m_leftImages;
         private Override m_override;
         private bool m_visible = true;
         private bool m_enabled = true;
-        private Color m_savedForeColor = Color.Empty;
+        private bool m_expanded;
+        private TreeNode m_shown;
 
         public UltraTreeNode() { }
 
-        public UltraTreeNode(string key) : base(key ?? "") { Name = key ?? ""; }
+        public UltraTreeNode(string key) : this(key, key) { }
 
-        public UltraTreeNode(string key, string text) : base(text ?? "") { Name = key ?? ""; }
+        public UltraTreeNode(string key, string text)
+        {
+            m_key = key ?? "";
+            m_text = text ?? "";
+        }
+
+        internal TreeNodesCollection Owner { get; set; }
+        internal UltraTreeNode ParentInternal { get; set; }
+        internal TreeNode ShownNode => m_shown;
 
         /// <summary>The node's key (unique among its siblings).</summary>
         public string Key
         {
-            get => Name;
-            set => Name = value ?? "";
+            get => m_key;
+            set
+            {
+                string k = value ?? "";
+                if (k == m_key) return;
+                if (k.Length > 0 && Owner != null && Owner.Exists(k)) throw new ArgumentException("Key already exists: " + k);
+                m_key = k;
+                if (m_shown != null) m_shown.Name = k;
+            }
+        }
+
+        public string Text
+        {
+            get => m_text;
+            set
+            {
+                m_text = value ?? "";
+                if (m_shown != null) m_shown.Text = m_text;
+            }
         }
 
         /// <summary>Child nodes (keyed).</summary>
-        public new TreeNodesCollection Nodes => m_nodes ?? (m_nodes = new TreeNodesCollection(base.Nodes, this, null));
+        public TreeNodesCollection Nodes => m_nodes ?? (m_nodes = new TreeNodesCollection(this, null));
 
-        /// <summary>Images shown left of the text.</summary>
+        /// <summary>Images shown left of the text (Images, or indexes/keys into the tree's ImageList).</summary>
         public ImagesCollection LeftImages
         {
             get
@@ -290,7 +346,7 @@ namespace Infragistics.Win.UltraWinTree
                 if (m_leftImages == null)
                 {
                     m_leftImages = new ImagesCollection();
-                    m_leftImages.Changed += (s, e) => RefreshImages();
+                    m_leftImages.Changed += (s, e) => RefreshImage();
                 }
                 return m_leftImages;
             }
@@ -300,51 +356,81 @@ namespace Infragistics.Win.UltraWinTree
 
         public bool Expanded
         {
-            get => IsExpanded;
-            set { if (value) Expand(); else Collapse(); }
+            get => m_shown != null ? m_shown.IsExpanded : m_expanded;
+            set
+            {
+                m_expanded = value;
+                if (m_shown == null) return;
+                if (value) m_shown.Expand(); else m_shown.Collapse();
+            }
         }
 
         /// <summary>True when this is the tree's selected node; True selects it.</summary>
         public bool Selected
         {
-            get => TreeView != null && TreeView.SelectedNode == this;
+            get => Control != null && Control.ActiveNode == this;
             set
             {
-                if (TreeView == null) return;
-                if (value) TreeView.SelectedNode = this;
-                else if (TreeView.SelectedNode == this) TreeView.SelectedNode = null;
+                UltraTree tree = Control;
+                if (tree == null) return;
+                if (value) tree.ActiveNode = this;
+                else if (tree.ActiveNode == this) tree.ActiveNode = null;
             }
         }
 
         public bool IsActive => Selected;
 
-        public new UltraTreeNode Parent => base.Parent as UltraTreeNode;
+        public UltraTreeNode Parent => ParentInternal;
 
         /// <summary>The tree holding the node (Nothing while in none).</summary>
-        public UltraTree Control => TreeView as UltraTree;
+        public UltraTree Control => Owner?.Control;
 
         /// <summary>The collection holding the node.</summary>
-        public TreeNodesCollection ParentNodesCollection => Parent?.Nodes ?? Control?.Nodes;
+        public TreeNodesCollection ParentNodesCollection => Owner;
+
+        public int Index => Owner?.IndexOf(this) ?? -1;
+
+        public int Level => ParentInternal == null ? 0 : ParentInternal.Level + 1;
 
         public UltraTreeNode RootNode
         {
             get
             {
                 UltraTreeNode n = this;
-                while (n.Parent != null) n = n.Parent;
+                while (n.ParentInternal != null) n = n.ParentInternal;
                 return n;
             }
         }
 
-        public bool IsRootLevelNode => base.Parent == null;
+        public bool IsRootLevelNode => ParentInternal == null;
 
-        public bool HasNodes => base.Nodes.Count > 0;
+        public bool HasNodes => m_nodes != null && m_nodes.Count > 0;
 
-        /// <summary>Kept (a WinForms tree cannot hide a node).</summary>
+        /// <summary>Texts from the root down, joined by the tree's PathSeparator.</summary>
+        public string FullPath
+        {
+            get
+            {
+                string sep = Control?.PathSeparator ?? "\\";
+                return ParentInternal == null ? m_text : ParentInternal.FullPath + sep + m_text;
+            }
+        }
+
+        public object Tag { get; set; }
+
+        public object DataKey { get; set; }
+
+        /// <summary>False: the node (and those below) is not shown.</summary>
         public bool Visible
         {
             get => m_visible;
-            set => m_visible = value;
+            set
+            {
+                if (m_visible == value) return;
+                m_visible = value;
+                if (!value) DetachDeep();
+                else if (Owner != null && Owner.IsShown) AttachDeep();
+            }
         }
 
         /// <summary>False: shown grey.</summary>
@@ -353,10 +439,8 @@ namespace Infragistics.Win.UltraWinTree
             get => m_enabled;
             set
             {
-                if (m_enabled == value) return;
                 m_enabled = value;
-                if (!value) { m_savedForeColor = ForeColor; ForeColor = SystemColors.GrayText; }
-                else ForeColor = m_savedForeColor;
+                if (m_shown != null) m_shown.ForeColor = value ? Color.Empty : SystemColors.GrayText;
             }
         }
 
@@ -368,41 +452,96 @@ namespace Infragistics.Win.UltraWinTree
 
         internal Override OverrideOrNull => m_override;
 
-        public object DataKey { get; set; }
-
         /// <summary>Designer marker (no effect).</summary>
         [EditorBrowsable(EditorBrowsableState.Never)]
         public string ForceApplyResources { get; set; }
 
+        /// <summary>Takes the node out of its collection.</summary>
+        public void Remove() => Owner?.Remove(this);
+
+        /// <summary>Scrolls so that the node is seen (expanding its parents).</summary>
+        public void BringIntoView() => m_shown?.EnsureVisible();
+
+        public void EnsureVisible() => m_shown?.EnsureVisible();
+
+        /// <summary>Starts editing the text (the tree's Override.LabelEdit must allow it).</summary>
+        public void BeginEdit() => m_shown?.BeginEdit();
+
+        public void EndEdit(bool cancel) => m_shown?.EndEdit(cancel);
+
         /// <summary>Expands this node and all below it.</summary>
-        public void ExpandAll(bool expand = true)
+        public void ExpandAll()
         {
-            if (expand) base.ExpandAll(); else Collapse(false);
+            Expanded = true;
+            if (m_nodes != null) foreach (UltraTreeNode n in m_nodes) n.ExpandAll();
         }
 
-        internal void RefreshImages()
+        public void CollapseAll()
+        {
+            if (m_nodes != null) foreach (UltraTreeNode n in m_nodes) n.CollapseAll();
+            Expanded = false;
+        }
+
+        public override string ToString() => m_text;
+
+        // ---------------------------------------------------------------- shown TreeNode
+
+        internal void AttachDeep()
+        {
+            if (!m_visible || m_shown != null) return;
+            TreeNodeCollection target = Owner?.ShownCollection;
+            if (target == null) return;
+            m_shown = new TreeNode(m_text) { Name = m_key, Tag = this };
+            if (!m_enabled) m_shown.ForeColor = SystemColors.GrayText;
+            target.Insert(Math.Min(Owner.ShownIndex(this), target.Count), m_shown);
+            RefreshImage();
+            if (m_nodes != null) foreach (UltraTreeNode n in m_nodes) n.AttachDeep();
+            if (m_expanded) m_shown.Expand();
+        }
+
+        internal void DetachDeep()
+        {
+            if (m_shown == null) return;
+            m_expanded = m_shown.IsExpanded;
+            if (m_nodes != null) foreach (UltraTreeNode n in m_nodes) n.ForgetShown();
+            TreeNode tn = m_shown;
+            m_shown = null;
+            tn.Remove();
+        }
+
+        private void ForgetShown()
+        {
+            if (m_shown == null) return;
+            m_expanded = m_shown.IsExpanded;
+            m_shown = null;
+            if (m_nodes != null) foreach (UltraTreeNode n in m_nodes) n.ForgetShown();
+        }
+
+        internal void OnShownTextEdited(string text) { m_text = text ?? ""; }
+
+        internal void OnShownExpandChanged(bool expanded) { m_expanded = expanded; }
+
+        internal void RefreshImage()
         {
             UltraTree tree = Control;
-            if (tree == null) return;
+            if (tree == null || m_shown == null) return;
             int idx = tree.DisplayImageIndex(this);
             if (idx < 0) return;
-            if (ImageIndex != idx) ImageIndex = idx;
-            if (SelectedImageIndex != idx) SelectedImageIndex = idx;
+            if (m_shown.ImageIndex != idx) m_shown.ImageIndex = idx;
+            if (m_shown.SelectedImageIndex != idx) m_shown.SelectedImageIndex = idx;
         }
 
         internal void RefreshImagesDeep()
         {
-            if (Control == null) return;
-            RefreshImages();
-            foreach (TreeNode n in base.Nodes)
-                (n as UltraTreeNode)?.RefreshImagesDeep();
+            RefreshImage();
+            if (m_nodes != null) foreach (UltraTreeNode n in m_nodes) n.RefreshImagesDeep();
         }
-
-        public override string ToString() => Text;
     }
 
-    public class UltraTree : TreeView, ISupportInitialize
+    /// <summary>A tree: a Control hosting a WinForms TreeView that shows the UltraTreeNodes.</summary>
+    public class UltraTree : Control, ISupportInitialize
     {
+        private readonly InnerTreeView m_tv;
         private readonly TreeNodesCollection m_nodes;
         private readonly SelectedNodesCollection m_selectedNodes;
         private Override m_override;
@@ -412,18 +551,38 @@ namespace Infragistics.Win.UltraWinTree
         private static readonly ConditionalWeakTable<Image, string> s_imageKeys = new ConditionalWeakTable<Image, string>();
         private Size m_leftImagesSize = new Size(16, 16);
         private int m_initCount;
+        private UIElementBorderStyle m_borderStyle;
 
         public UltraTree()
         {
-            m_nodes = new TreeNodesCollection(base.Nodes, null, this);
+            m_tv = new InnerTreeView(this) { Dock = DockStyle.Fill, HideSelection = false };
+            SetStyle(ControlStyles.Selectable, true);
+            Controls.Add(m_tv);
+            m_nodes = new TreeNodesCollection(null, this);
             m_selectedNodes = new SelectedNodesCollection(this);
-            HideSelection = false;
+            m_tv.KeyDown += (s, e) => OnKeyDown(e);
+            m_tv.KeyUp += (s, e) => OnKeyUp(e);
+            m_tv.KeyPress += (s, e) => OnKeyPress(e);
+            m_tv.Click += (s, e) => OnClick(e);
+            m_tv.DoubleClick += (s, e) => OnDoubleClick(e);
+            m_tv.MouseDown += (s, e) => OnMouseDown(e);
+            m_tv.MouseUp += (s, e) => OnMouseUp(e);
+            m_tv.MouseMove += (s, e) => OnMouseMove(e);
+            m_tv.MouseClick += (s, e) => OnMouseClick(e);
+            m_tv.MouseDoubleClick += (s, e) => OnMouseDoubleClick(e);
+            Size = new Size(120, 120);
         }
+
+        internal TreeView TreeViewInternal => m_tv;
+
+        /// <summary>The hosted WinForms TreeView.</summary>
+        [Browsable(false)]
+        public TreeView TreeView => m_tv;
 
         // ------------------------------------------------------------ nodes and selection
 
         /// <summary>Root nodes (keyed).</summary>
-        public new TreeNodesCollection Nodes => m_nodes;
+        public TreeNodesCollection Nodes => m_nodes;
 
         /// <summary>The selected nodes.</summary>
         public SelectedNodesCollection SelectedNodes => m_selectedNodes;
@@ -432,8 +591,21 @@ namespace Infragistics.Win.UltraWinTree
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
         public UltraTreeNode ActiveNode
         {
-            get => SelectedNode as UltraTreeNode;
-            set => SelectedNode = value;
+            get => m_tv.SelectedNode?.Tag as UltraTreeNode;
+            set
+            {
+                if (value == null) { m_tv.SelectedNode = null; return; }
+                if (value.Control != this) throw new ArgumentException("The node does not belong to this tree.");
+                if (value.ShownNode != null) m_tv.SelectedNode = value.ShownNode;
+            }
+        }
+
+        /// <summary>The first shown node.</summary>
+        [Browsable(false)]
+        public UltraTreeNode TopNode
+        {
+            get => m_tv.TopNode?.Tag as UltraTreeNode;
+            set { if (value?.ShownNode != null) m_tv.TopNode = value.ShownNode; }
         }
 
         /// <summary>The node with that key anywhere in the tree (Nothing when none).</summary>
@@ -448,20 +620,30 @@ namespace Infragistics.Win.UltraWinTree
             foreach (UltraTreeNode n in nodes)
             {
                 if (string.Equals(n.Key, key, StringComparison.Ordinal)) return n;
+                if (!n.HasNodes) continue;
                 UltraTreeNode f = Find(n.Nodes, key);
                 if (f != null) return f;
             }
             return null;
         }
 
-        public UltraTreeNode GetNodeFromPoint(Point pt) => GetNodeAt(pt) as UltraTreeNode;
+        /// <summary>The node at that point of the control (Nothing when none).</summary>
+        public UltraTreeNode GetNodeFromPoint(Point pt) => m_tv.GetNodeAt(pt)?.Tag as UltraTreeNode;
 
-        public UltraTreeNode GetNodeFromPoint(int x, int y) => GetNodeAt(x, y) as UltraTreeNode;
+        public UltraTreeNode GetNodeFromPoint(int x, int y) => GetNodeFromPoint(new Point(x, y));
+
+        public void ExpandAll() { foreach (UltraTreeNode n in m_nodes) n.ExpandAll(); }
+
+        public void CollapseAll() { foreach (UltraTreeNode n in m_nodes) n.CollapseAll(); }
+
+        public void BeginUpdate() => m_tv.BeginUpdate();
+
+        public void EndUpdate() => m_tv.EndUpdate();
 
         // ------------------------------------------------------------ look
 
         /// <summary>The images node LeftImages may refer to by index or key.</summary>
-        public new ImageList ImageList
+        public ImageList ImageList
         {
             get => m_imageList;
             set { m_imageList = value; RebuildImages(); }
@@ -476,9 +658,9 @@ namespace Infragistics.Win.UltraWinTree
             set { try { SetLineColor(value); } catch (Exception) { } }
         }
 
-        private Color GetLineColor() => LineColor;
+        private Color GetLineColor() => m_tv.LineColor;
 
-        private void SetLineColor(Color c) { LineColor = c; }
+        private void SetLineColor(Color c) { m_tv.LineColor = c; }
 
         /// <summary>Size node images are shown at.</summary>
         public Size LeftImagesSize
@@ -505,30 +687,75 @@ namespace Infragistics.Win.UltraWinTree
             }
         }
 
+        public bool HideSelection
+        {
+            get => m_tv.HideSelection;
+            set => m_tv.HideSelection = value;
+        }
+
+        public bool ShowRootLines
+        {
+            get => m_tv.ShowRootLines;
+            set => m_tv.ShowRootLines = value;
+        }
+
+        public bool ShowLines
+        {
+            get => m_tv.ShowLines;
+            set => m_tv.ShowLines = value;
+        }
+
+        public bool Scrollable
+        {
+            get => m_tv.Scrollable;
+            set => m_tv.Scrollable = value;
+        }
+
+        public int Indent
+        {
+            get => m_tv.Indent;
+            set => m_tv.Indent = value;
+        }
+
+        public string PathSeparator
+        {
+            get => m_tv.PathSeparator;
+            set => m_tv.PathSeparator = value;
+        }
+
+        public UIElementBorderStyle BorderStyle
+        {
+            get => m_borderStyle;
+            set
+            {
+                m_borderStyle = value;
+                m_tv.BorderStyle = value == UIElementBorderStyle.None ? System.Windows.Forms.BorderStyle.None
+                    : value == UIElementBorderStyle.Solid ? System.Windows.Forms.BorderStyle.FixedSingle
+                    : System.Windows.Forms.BorderStyle.Fixed3D;
+            }
+        }
+
         public ViewStyle ViewStyle { get; set; }
         public UltraTreeDisplayStyle DisplayStyle { get; set; }
-        public UIElementBorderStyle BorderStyleUltra { get; set; }
         public Infragistics.Win.Appearance Appearance { get; set; }
         public DefaultableBoolean UseOsThemes { get; set; }
 
         // ------------------------------------------------------------ events (Infragistics style)
 
-        public new event AfterNodeSelectEventHandler AfterSelect;
-        public new event BeforeNodeSelectEventHandler BeforeSelect;
+        public event AfterNodeSelectEventHandler AfterSelect;
+        public event BeforeNodeSelectEventHandler BeforeSelect;
         public event AfterNodeChangedEventHandler AfterActivate;
         public event BeforeNodeChangedEventHandler BeforeActivate;
-        public new event AfterNodeChangedEventHandler AfterExpand;
-        public new event AfterNodeChangedEventHandler AfterCollapse;
-        public new event BeforeNodeChangedEventHandler BeforeExpand;
-        public new event BeforeNodeChangedEventHandler BeforeCollapse;
-        public new event AfterNodeChangedEventHandler AfterLabelEdit;
-        public new event BeforeNodeChangedEventHandler BeforeLabelEdit;
+        public event AfterNodeChangedEventHandler AfterExpand;
+        public event AfterNodeChangedEventHandler AfterCollapse;
+        public event BeforeNodeChangedEventHandler BeforeExpand;
+        public event BeforeNodeChangedEventHandler BeforeCollapse;
+        public event AfterNodeChangedEventHandler AfterLabelEdit;
+        public event BeforeNodeChangedEventHandler BeforeLabelEdit;
 
-        protected override void OnBeforeSelect(TreeViewCancelEventArgs e)
+        internal void RaiseBeforeSelect(TreeViewCancelEventArgs e)
         {
-            base.OnBeforeSelect(e);
-            if (e.Cancel) return;
-            var node = e.Node as UltraTreeNode;
+            var node = e.Node?.Tag as UltraTreeNode;
             var be = new BeforeSelectEventArgs(new SelectedNodesCollection(node == null ? new UltraTreeNode[0] : new[] { node }));
             BeforeSelect?.Invoke(this, be);
             if (be.Cancel) { e.Cancel = true; return; }
@@ -540,65 +767,73 @@ namespace Infragistics.Win.UltraWinTree
             }
         }
 
-        protected override void OnAfterSelect(TreeViewEventArgs e)
+        internal void RaiseAfterSelect(TreeViewEventArgs e)
         {
-            base.OnAfterSelect(e);
             AfterSelect?.Invoke(this, new SelectEventArgs(new SelectedNodesCollection(m_selectedNodes.All)));
-            if (e.Node is UltraTreeNode node) AfterActivate?.Invoke(this, new NodeEventArgs(node));
+            if (e.Node?.Tag is UltraTreeNode node) AfterActivate?.Invoke(this, new NodeEventArgs(node));
         }
 
-        protected override void OnBeforeExpand(TreeViewCancelEventArgs e)
+        internal void RaiseBeforeExpandCollapse(TreeViewCancelEventArgs e, bool expand)
         {
-            base.OnBeforeExpand(e);
-            if (!e.Cancel && e.Node is UltraTreeNode n)
-            {
-                var ce = new CancelableNodeEventArgs(n);
-                BeforeExpand?.Invoke(this, ce);
-                e.Cancel = ce.Cancel;
-            }
+            if (!(e.Node?.Tag is UltraTreeNode n)) return;
+            var ce = new CancelableNodeEventArgs(n);
+            (expand ? BeforeExpand : BeforeCollapse)?.Invoke(this, ce);
+            if (ce.Cancel) e.Cancel = true;
         }
 
-        protected override void OnAfterExpand(TreeViewEventArgs e)
+        internal void RaiseAfterExpandCollapse(TreeViewEventArgs e, bool expand)
         {
-            base.OnAfterExpand(e);
-            if (e.Node is UltraTreeNode n) AfterExpand?.Invoke(this, new NodeEventArgs(n));
+            if (!(e.Node?.Tag is UltraTreeNode n)) return;
+            n.OnShownExpandChanged(expand);
+            (expand ? AfterExpand : AfterCollapse)?.Invoke(this, new NodeEventArgs(n));
         }
 
-        protected override void OnBeforeCollapse(TreeViewCancelEventArgs e)
+        internal void RaiseBeforeLabelEdit(NodeLabelEditEventArgs e)
         {
-            base.OnBeforeCollapse(e);
-            if (!e.Cancel && e.Node is UltraTreeNode n)
-            {
-                var ce = new CancelableNodeEventArgs(n);
-                BeforeCollapse?.Invoke(this, ce);
-                e.Cancel = ce.Cancel;
-            }
-        }
-
-        protected override void OnAfterCollapse(TreeViewEventArgs e)
-        {
-            base.OnAfterCollapse(e);
-            if (e.Node is UltraTreeNode n) AfterCollapse?.Invoke(this, new NodeEventArgs(n));
-        }
-
-        protected override void OnBeforeLabelEdit(NodeLabelEditEventArgs e)
-        {
-            base.OnBeforeLabelEdit(e);
-            if (e.CancelEdit || !(e.Node is UltraTreeNode n)) return;
+            if (!(e.Node?.Tag is UltraTreeNode n)) return;
             if (n.OverrideOrNull != null && n.OverrideOrNull.LabelEdit == DefaultableBoolean.False) { e.CancelEdit = true; return; }
             var ce = new CancelableNodeEventArgs(n);
             BeforeLabelEdit?.Invoke(this, ce);
             if (ce.Cancel) e.CancelEdit = true;
         }
 
-        protected override void OnAfterLabelEdit(NodeLabelEditEventArgs e)
+        internal void RaiseAfterLabelEdit(NodeLabelEditEventArgs e)
         {
-            base.OnAfterLabelEdit(e);
-            if (e.CancelEdit || e.Label == null || !(e.Node is UltraTreeNode n)) return;
-            n.Text = e.Label;
+            if (e.CancelEdit || e.Label == null || !(e.Node?.Tag is UltraTreeNode n)) return;
+            n.OnShownTextEdited(e.Label);
             AfterLabelEdit?.Invoke(this, new NodeEventArgs(n));
-            // A handler that changed the text again keeps its text.
-            if (n.Text != e.Label) e.CancelEdit = true;
+            // A handler that set another text keeps it.
+            if (n.Text != e.Label)
+            {
+                e.CancelEdit = true;
+                n.Text = n.Text;
+            }
+        }
+
+        // ------------------------------------------------------------ the host control
+
+        protected override void OnGotFocus(EventArgs e)
+        {
+            base.OnGotFocus(e);
+            if (m_tv.CanFocus) m_tv.Focus();
+        }
+
+        protected override void OnBackColorChanged(EventArgs e)
+        {
+            base.OnBackColorChanged(e);
+            if (BackColor.A == 255) m_tv.BackColor = BackColor;
+        }
+
+        protected override void OnForeColorChanged(EventArgs e)
+        {
+            base.OnForeColorChanged(e);
+            m_tv.ForeColor = ForeColor;
+        }
+
+        protected override void OnContextMenuStripChanged(EventArgs e)
+        {
+            base.OnContextMenuStripChanged(e);
+            m_tv.ContextMenuStrip = ContextMenuStrip;
         }
 
         // ------------------------------------------------------------ ISupportInitialize
@@ -618,8 +853,8 @@ namespace Infragistics.Win.UltraWinTree
         private void ApplyOverride()
         {
             if (m_override == null) return;
-            LabelEdit = m_override.LabelEdit == DefaultableBoolean.True;
-            if (m_override.ItemHeight > 0) ItemHeight = m_override.ItemHeight;
+            m_tv.LabelEdit = m_override.LabelEdit == DefaultableBoolean.True;
+            if (m_override.ItemHeight > 0) m_tv.ItemHeight = m_override.ItemHeight;
         }
 
         /// <summary>Forgets the shown images and shows every node's LeftImages again.</summary>
@@ -643,9 +878,9 @@ namespace Infragistics.Win.UltraWinTree
             if (m_display != null) return;
             m_display = new ImageList { ColorDepth = ColorDepth.Depth32Bit, ImageSize = m_leftImagesSize };
             m_display.Images.Add(Blank());
-            base.ImageList = m_display;
-            base.ImageIndex = 0;
-            base.SelectedImageIndex = 0;
+            m_tv.ImageList = m_display;
+            m_tv.ImageIndex = 0;
+            m_tv.SelectedImageIndex = 0;
         }
 
         /// <summary>Index in the shown image list for the node's LeftImages (0: none; -1: nothing to set).</summary>
@@ -656,7 +891,7 @@ namespace Infragistics.Win.UltraWinTree
             if (left != null)
                 foreach (object o in left)
                 {
-                    Image img = ImageResolverPublic(o);
+                    Image img = ResolveImage(o);
                     if (img != null) images.Add(img);
                 }
             if (images.Count == 0) return m_display == null ? -1 : 0;
@@ -671,7 +906,7 @@ namespace Infragistics.Win.UltraWinTree
             return idx;
         }
 
-        private Image ImageResolverPublic(object o)
+        private Image ResolveImage(object o)
         {
             switch (o)
             {
@@ -730,6 +965,62 @@ namespace Infragistics.Win.UltraWinTree
             }
             try { s_imageKeys.Add(img, key); } catch (ArgumentException) { }
             return key;
+        }
+
+        /// <summary>The hosted TreeView; hands its events to the UltraTree.</summary>
+        private sealed class InnerTreeView : TreeView
+        {
+            private readonly UltraTree m_owner;
+
+            public InnerTreeView(UltraTree owner) { m_owner = owner; }
+
+            protected override void OnBeforeSelect(TreeViewCancelEventArgs e)
+            {
+                base.OnBeforeSelect(e);
+                if (!e.Cancel) m_owner.RaiseBeforeSelect(e);
+            }
+
+            protected override void OnAfterSelect(TreeViewEventArgs e)
+            {
+                base.OnAfterSelect(e);
+                m_owner.RaiseAfterSelect(e);
+            }
+
+            protected override void OnBeforeExpand(TreeViewCancelEventArgs e)
+            {
+                base.OnBeforeExpand(e);
+                if (!e.Cancel) m_owner.RaiseBeforeExpandCollapse(e, true);
+            }
+
+            protected override void OnAfterExpand(TreeViewEventArgs e)
+            {
+                base.OnAfterExpand(e);
+                m_owner.RaiseAfterExpandCollapse(e, true);
+            }
+
+            protected override void OnBeforeCollapse(TreeViewCancelEventArgs e)
+            {
+                base.OnBeforeCollapse(e);
+                if (!e.Cancel) m_owner.RaiseBeforeExpandCollapse(e, false);
+            }
+
+            protected override void OnAfterCollapse(TreeViewEventArgs e)
+            {
+                base.OnAfterCollapse(e);
+                m_owner.RaiseAfterExpandCollapse(e, false);
+            }
+
+            protected override void OnBeforeLabelEdit(NodeLabelEditEventArgs e)
+            {
+                base.OnBeforeLabelEdit(e);
+                if (!e.CancelEdit) m_owner.RaiseBeforeLabelEdit(e);
+            }
+
+            protected override void OnAfterLabelEdit(NodeLabelEditEventArgs e)
+            {
+                base.OnAfterLabelEdit(e);
+                m_owner.RaiseAfterLabelEdit(e);
+            }
         }
     }
 }

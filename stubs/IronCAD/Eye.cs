@@ -111,34 +111,37 @@ namespace IronCAD
         public object Construction { get; set; } = -1;
 
         public IEnumerable<Variable> Variables => m_Variables.Values;
+        public IEnumerable<KeyValuePair<string, Variable>> VariableEntries => m_Variables;
 
+        /// <summary>A variable by its id (an Eye*Variables value or its number) and index.</summary>
         public Variable Variable(object id, object index = null)
         {
-            string key = id + "/" + index;
+            string key = Convert.ToInt32(id) + "/" + Convert.ToInt32(index ?? 0);
             if (!m_Variables.TryGetValue(key, out Variable variable))
             {
-                m_Variables[key] = variable = Bind(id.ToString()) ?? new Variable();
+                m_Variables[key] = variable = Bind(Convert.ToInt32(id)) ?? new Variable();
                 variable.Owner = this;
             }
 
             return variable;
         }
 
-        private Variable Bind(string name)
+        private Variable Bind(int id)
         {
-            double[] target = Type == EyeShapeComponentTypes.triSizeBox ? Shape.Size
-                : Type == EyeShapeComponentTypes.triPosition ? Shape.Position
-                : Type == EyeShapeComponentTypes.triAnchor ? Shape.Anchor : null;
-            string[] names = Type == EyeShapeComponentTypes.triSizeBox ? new[] { "triLength", "triWidth", "triHeight" } : new[] { "triX", "triY", "triZ" };
-            int axis = Array.IndexOf(names, name);
-            if (target != null && axis >= 0)
+            if (Type == EyeShapeComponentTypes.triSizeBox && id <= (int)EyeSizeboxComponentVariables.triHeight)
             {
                 // The shape view counts in millimetres, the scene in metres.
-                return new Variable(() => target[axis] * 1000, v => { target[axis] = Convert.ToDouble(v, CultureInfo.InvariantCulture) / 1000; Shape.Doc?.Changed(); });
+                return new Variable(() => Shape.Size[id] * 1000, v => { Shape.Size[id] = Convert.ToDouble(v, CultureInfo.InvariantCulture) / 1000; Shape.Doc?.Changed(); });
             }
 
-            axis = Array.IndexOf(new[] { "triRotX", "triRotY", "triRotZ", "triRotAngle" }, name);
-            if (Type == EyeShapeComponentTypes.triPosition && axis >= 0)
+            double[] target = Type == EyeShapeComponentTypes.triPosition ? Shape.Position : Type == EyeShapeComponentTypes.triAnchor ? Shape.Anchor : null;
+            if (target != null && id <= (int)EyePositionAndAnchorComponentVariables.triZ)
+            {
+                return new Variable(() => target[id] * 1000, v => { target[id] = Convert.ToDouble(v, CultureInfo.InvariantCulture) / 1000; Shape.Doc?.Changed(); });
+            }
+
+            int axis = id - (int)EyePositionAndAnchorComponentVariables.triRotX;
+            if (Type == EyeShapeComponentTypes.triPosition && axis >= 0 && axis < 4)
             {
                 return new Variable(() => Shape.Rotation4[axis], v => Shape.Rotation4[axis] = Convert.ToDouble(v, CultureInfo.InvariantCulture));
             }
@@ -268,6 +271,8 @@ namespace IronCAD
             return new ComponentList(type, this, list);
         }
 
+        public IEnumerable<Component> AllComponents => m_Components.Values.SelectMany(list => list);
+
         public ShapeList Shapes(object type = null) =>
             new ShapeList(this, type, type == null ? Children : Children.Where(c => (int)c.Type == Convert.ToInt32(type)).ToList());
 
@@ -279,7 +284,7 @@ namespace IronCAD
         public object Page => Doc?.App?.ActivePage;
 
         /// <summary>Evaluates every expression of the shape and its children, as the host's regeneration does.</summary>
-        public void Update()
+        public void Update(bool updateChildren = true)
         {
             foreach (Parameter parameter in Parameters.Where(p => p.Expression.Length > 0))
             {
@@ -297,6 +302,26 @@ namespace IronCAD
 
         public void ResetSizeBox()
         {
+        }
+
+        public void Delete() => RemoveEx(false);
+
+        /// <summary>
+        /// As the host does on an event (double-click, update): when the shape's behavior hands
+        /// the event to its add-on, creates the class whose id the AddOn component holds and calls
+        /// its method. False when the shape hands the event to no add-on.
+        /// </summary>
+        public bool Raise(EyeBehaviorComponentVariables behavior, string method, params object[] arguments)
+        {
+            if (!m_Components.TryGetValue(EyeShapeComponentTypes.triUIBehavior, out List<Component> behaviors) || !m_Components.TryGetValue(EyeShapeComponentTypes.triAddOn, out List<Component> addOns)
+                || behaviors.Count == 0 || addOns.Count == 0 || !Equals(behaviors[0].Variable(behavior).Value, EyeEventActions.triExecuteAddOn))
+            {
+                return false;
+            }
+
+            object addOn = App.CreateObject((string)addOns[0].Variable(EyeAddOnComponentVariables.triClassID).Value);
+            addOn.GetType().GetMethod(method).Invoke(addOn, arguments);
+            return true;
         }
 
         /// <summary>The position component's rotation as a matrix.</summary>
@@ -473,7 +498,7 @@ namespace IronCAD
 
         public ZMathPoint CreateMathPoint(object vXYZ)
         {
-            double[] p = Profile.Doubles(vXYZ);
+            double[] p = vXYZ == null ? new double[3] : Profile.Doubles(vXYZ);
             return Body.Point(p[0], p[1], p[2]);
         }
 

@@ -172,7 +172,7 @@ namespace IronCAD
 
         /// <summary>
         /// Makes the class registered under progId: among the program's assemblies, the one whose
-        /// ProgId attribute or full name is progId.
+        /// ProgId attribute, full name or class id ("{...}") is progId.
         /// </summary>
         public static object CreateObject(string progId)
         {
@@ -186,7 +186,7 @@ namespace IronCAD
             {
                 Type[] types;
                 try { types = assembly.GetTypes(); } catch (ReflectionTypeLoadException e) { types = e.Types.Where(t => t != null).ToArray(); }
-                Type type = types.FirstOrDefault(t => t.FullName == progId ||
+                Type type = types.FirstOrDefault(t => t.FullName == progId || (t.IsClass && t.GUID.ToString("B").Equals(progId, StringComparison.OrdinalIgnoreCase)) ||
                     t.GetCustomAttributes(typeof(ProgIdAttribute), false).Cast<ProgIdAttribute>().Any(p => p.Value == progId));
                 if (type != null)
                 {

@@ -1,11 +1,14 @@
 // Stand-in for the IronCAD host's scene files: a scene is kept as plain XML, one element per
 // node (Assembly, Part, Extrude, Pattern, ... or Element type="Z_ELEMENT_..."), with its custom
-// properties as Property children.
+// properties as Property children, and what add-ins keep on it: AttributeSet, Parameter,
+// Component (shape view variables), Extension (objects by ProgId) and Finish children.
 using System;
+using System.Collections.Generic;
 using System.Globalization;
 using System.Linq;
 using System.Xml.Linq;
 using interop.ICApiIronCAD;
+using IronCADCOMInterop;
 
 namespace IronCAD
 {
@@ -15,9 +18,17 @@ namespace IronCAD
         {
             XElement root = XElement.Load(path);
             SceneDoc doc = new SceneDoc(System.IO.Path.GetFullPath(path));
-            foreach (XElement node in root.Elements().Where(n => n.Name != "Property"))
+            foreach (XElement node in root.Elements().Where(n => !s_Data.Contains(n.Name.LocalName)))
             {
                 doc.Root.Add(Read(node));
+            }
+
+            foreach (Element element in doc.Root.Descendants())
+            {
+                foreach (object extension in element.Extensions.Values)
+                {
+                    (extension as IZExtensionDataObject)?.OnLoadCompleted(element);
+                }
             }
 
             return doc;
@@ -51,7 +62,46 @@ namespace IronCAD
                 element.Properties.AddCustomProp((string)property.Attribute("name"), (string)property.Attribute("value"), true);
             }
 
-            foreach (XElement child in node.Elements().Where(n => n.Name != "Property"))
+            element.Anchor = Numbers((string)node.Attribute("anchor"));
+            element.Rotation4 = node.Attribute("rotation") != null ? Numbers((string)node.Attribute("rotation")) : element.Rotation4;
+            element.Flipped = (bool?)node.Attribute("flipped") ?? false;
+            foreach (XElement set in node.Elements("AttributeSet"))
+            {
+                IZAttributeSet attributes = element.Attributes.CreateAttributeSet((string)set.Attribute("name"));
+                set.Elements("Attribute").ToList().ForEach(a => attributes.Add((string)a.Attribute("name"), Value(a), true));
+            }
+
+            node.Elements("Parameter").ToList().ForEach(p => element.Parameters.Add(new Parameter(element, (string)p.Attribute("name"), Value(p)) { Notes = (string)p.Attribute("notes") ?? string.Empty }));
+            foreach (IGrouping<string, XElement> components in node.Elements("Component").GroupBy(c => (string)c.Attribute("type")))
+            {
+                ComponentList list = element.Components((EyeShapeComponentTypes)Enum.Parse(typeof(EyeShapeComponentTypes), components.Key));
+                int index = 0;
+                foreach (XElement component in components)
+                {
+                    Component target = ++index <= list.Count ? list.Item(index) : list.Add();
+                    foreach (XElement variable in component.Elements("Variable"))
+                    {
+                        string[] key = ((string)variable.Attribute("key")).Split('/');
+                        Variable read = target.Variable(int.Parse(key[0]), int.Parse(key[1]));
+                        read.Value = Value(variable);
+                        read.Lock = (bool?)variable.Attribute("lock") ?? false;
+                    }
+                }
+            }
+
+            foreach (XElement finish in node.Elements("Finish"))
+            {
+                SurfaceFinish target = (int?)finish.Attribute("face") is int face ? (SurfaceFinish)element.PartBody.GetSurfaceFinish(face, true) : element.Finish;
+                target.Color = (int)finish.Attribute("color");
+                if (finish.Attribute("texture") != null) target.CreateTexture((string)finish.Attribute("texture"));
+            }
+
+            foreach (XElement extension in node.Elements("Extension"))
+            {
+                element.Extensions[(string)extension.Attribute("progId")] = App.CreateObject((string)extension.Attribute("progId"));
+            }
+
+            foreach (XElement child in node.Elements().Where(n => !s_Data.Contains(n.Name.LocalName)))
             {
                 element.Add(Read(child));
             }
@@ -82,8 +132,36 @@ namespace IronCAD
             }
 
             node.Add(element.Properties.Items.Select(p => new XElement("Property", new XAttribute("name", p.Key), new XAttribute("value", Convert.ToString(p.Value, CultureInfo.InvariantCulture)))));
+            if (element.Anchor.Any(v => v != 0)) node.Add(new XAttribute("anchor", Text(element.Anchor)));
+            if (element.Rotation4[3] != 0) node.Add(new XAttribute("rotation", Text(element.Rotation4)));
+            if (element.Flipped) node.Add(new XAttribute("flipped", true));
+            node.Add(element.Attributes.Sets.Select(set => new XElement("AttributeSet", new XAttribute("name", set.Key),
+                set.Value.Items.Select(a => Typed(new XElement("Attribute", new XAttribute("name", a.Key)), a.Value)))));
+            node.Add(element.Parameters.Select(p => Typed(new XElement("Parameter", new XAttribute("name", p.Name), new XAttribute("notes", p.Notes)), p.Value)));
+            node.Add(element.AllComponents.Select(c => new XElement("Component", new XAttribute("type", c.Type),
+                c.VariableEntries.Where(v => v.Value.Value != null).Select(v => Typed(new XElement("Variable", new XAttribute("key", v.Key), new XAttribute("lock", v.Value.Lock)), v.Value.Value)))));
+            node.Add(new[] { new KeyValuePair<int, SurfaceFinish>(0, element.Finish) }.Concat(element.PartBody.Finishes).Where(f => f.Key > 0 || f.Value.Texture != null || f.Value.Color != new SurfaceFinish().Color).Select(f => new XElement("Finish",
+                f.Key > 0 ? new XAttribute("face", f.Key) : null, new XAttribute("color", f.Value.Color), f.Value.Texture != null ? new XAttribute("texture", ((Image)f.Value.Texture).File) : null)));
+            node.Add(element.Extensions.Keys.Select(progId => new XElement("Extension", new XAttribute("progId", progId))));
             node.Add(element.Children.Select(Write));
             return node;
+        }
+
+        private static readonly string[] s_Data = { "Property", "AttributeSet", "Parameter", "Component", "Extension", "Finish" };
+
+        /// <summary>A value with its type, so that it reads back as the same type.</summary>
+        private static XElement Typed(XElement node, object value)
+        {
+            if (value != null) node.Add(new XAttribute("type", value.GetType().FullName), new XAttribute("value", Convert.ToString(value, CultureInfo.InvariantCulture)));
+            return node;
+        }
+
+        private static object Value(XElement node)
+        {
+            string text = (string)node.Attribute("value");
+            if (text == null) return null;
+            Type type = Type.GetType((string)node.Attribute("type")) ?? typeof(EyeShapeTypes).Assembly.GetType((string)node.Attribute("type"));
+            return type.IsEnum ? Enum.Parse(type, text) : Convert.ChangeType(text, type, CultureInfo.InvariantCulture);
         }
 
         /// <summary>Assembly -> Z_ELEMENT_ASSEMBLY, Extrude -> Z_ELEMENT_FEATURE_EXTRUDE, ...</summary>

@@ -1,0 +1,60 @@
+Imports interop.ICApiIronCAD
+Imports IronCAD
+Imports IxnoVio
+
+Public Class PanelTests
+
+    Private Shared Function NewPanel(host As Host, Optional panel As Pannello = Nothing) As Element
+        Return If(panel, New Pannello()).CreateNewPanelPart(host.Page.Shape, 600, 400, 18, False, False, "Boards", "Chipboard", "White")
+    End Function
+
+    <Fact>
+    Public Sub CreateNewPanelPartMakesAPanelInTheScene()
+        Using host As New Host()
+            Dim panel As New Pannello()
+            Dim part As Element = NewPanel(host, panel)
+            Assert.Equal(eZElementType.Z_ELEMENT_PART, part.Type)
+            Assert.Equal({0.018, 0.4, 0.6}, part.BodySize.Select(Function(v) Math.Round(v, 6)))
+            Assert.Equal("White", part.Material)
+            Assert.Equal("PB18-White", part.BOMPartNumber)
+            Assert.Equal("Chipboard White 400x600x18", part.BOMDescription)
+            Assert.Equal("Chipboard", part.Attributes.Sets("GARDENIAPanello")("Material").AttributeValue)
+            Assert.Equal("600", part.Properties.GetValueByName("GARDENIA_PAN_L").ToString())
+            Assert.Equal(0.4 * 0.6 * 1.1 * 10.2, panel.GetTotalPrice(), 6)
+            Assert.Equal("", host.All)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UpdateRefreshesThePanelPropertiesAfterASizeChange()
+        Using host As New Host()
+            Dim part As Element = NewPanel(host)
+            part.Children(0).Components(IronCADCOMInterop.EyeShapeComponentTypes.triSizeBox).Item(1).Variable(IronCADCOMInterop.EyeSizeboxComponentVariables.triWidth).Value = 500
+            Call New Pannello().Update(part)
+            Assert.Equal("500", part.Properties.GetValueByName("GARDENIA_PAR_H").ToString())
+            Assert.Equal("500", part.Properties.GetValueByName("GARDENIA_PAN_H").ToString())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HoveringAPanelDrawsItsInformation()
+        Using host As New Host()
+            Dim part As Element = NewPanel(host)
+            Dim renderer As New Renderer()
+            part.Extensions("IxnoVio.PannelloEDO").OnHotDraw(part, renderer, False)
+            Dim texts As String = String.Join("|", renderer.Texts)
+            Assert.Contains("Chipboard", texts)
+            Assert.Contains("600", texts)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub DroppingThePanelItemAsksForTheLicence()
+        Using host As New Host()
+            Call New Pannello().OnDragDropCreatePanel(New DropHook(host.App, 0, 0, 0))
+            Assert.Contains("License not found", host.All)
+            Assert.Empty(host.App.Scene.Root.Children)
+        End Using
+    End Sub
+
+End Class
