@@ -31,7 +31,7 @@ namespace IcSolvatia.Tests
             {
                 // A message box draws its text itself: read it from the box's own field.
                 FieldInfo field = form.GetType().GetField("msgbox_text", BindingFlags.Instance | BindingFlags.NonPublic);
-                Texts.Add(form.Text + ": " + (field != null ? field.GetValue(form) : string.Empty));
+                Texts.Add(form.GetType().Name + " " + form.Text + ": " + (field != null ? field.GetValue(form) : string.Empty));
                 Answer(form);
             }
         }

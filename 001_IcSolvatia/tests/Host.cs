@@ -15,6 +15,7 @@ namespace IcSolvatia.Tests
         private static readonly string s_LocationFile = Path.Combine(System.Environment.GetFolderPath(System.Environment.SpecialFolder.CommonApplicationData), "CalroniaAddIn", "IcSolvatia", "ConfigurationLocation.xml");
         private readonly string m_SavedLocation;
         public readonly App App;
+        public readonly HostWindow Window;
         public readonly Dialogs Dialogs = new Dialogs();
         public readonly string Output;
 
@@ -30,6 +31,8 @@ namespace IcSolvatia.Tests
             File.WriteAllText(s_LocationFile, "<ConfigurationLocation><ConfigurationFolder>" + folder + "</ConfigurationFolder></ConfigurationLocation>");
 
             App = new App(SceneFile.Load(Path.Combine(config, scene))) { ApplicationVersion = version };
+            Window = new HostWindow(App);
+            Window.Handle.ToString();
             App.LoadAddIn("IcSolvaTia.Addin.AddInManager");
             Dialogs.Texts.Clear();
         }
@@ -54,6 +57,7 @@ namespace IcSolvatia.Tests
         public void Dispose()
         {
             App.UnloadAddIns();
+            Window.Dispose();
             Dialogs.Dispose();
             if (m_SavedLocation != null)
             {

@@ -8,11 +8,13 @@ Friend NotInheritable Class Host
     Implements IDisposable
 
     Public ReadOnly App As New App(New SceneDoc("Scene1.xml"))
+    Public ReadOnly Window As New HostWindow(App)
     Public ReadOnly Texts As New List(Of String)
     Public Answer As Action(Of Form) = Sub(f) f.Close()
     Private ReadOnly m_Seen As New HashSet(Of Form)
 
     Public Sub New()
+        Window.Handle.ToString()
         AddHandler Application.Idle, AddressOf OnIdle
     End Sub
 
@@ -38,5 +40,6 @@ Friend NotInheritable Class Host
 
     Public Sub Dispose() Implements IDisposable.Dispose
         RemoveHandler Application.Idle, AddressOf OnIdle
+        Window.Dispose()
     End Sub
 End Class

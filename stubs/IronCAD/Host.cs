@@ -134,7 +134,11 @@ namespace IronCAD
         public App(SceneDoc doc)
         {
             ActiveDoc = doc;
+            Current = this;
         }
+
+        /// <summary>The running host, as outside libraries find it.</summary>
+        public static App Current { get; private set; }
 
         public IZDoc ActiveDoc
         {

@@ -1,15 +1,26 @@
 // Stand-in for the outside library OKEQuery, the joint between the C# add-in and the IxnoVio panel
-// classes. Only the members the add-in calls; see the project README.
+// classes in the running host (IronCAD.App.Current). Only the members the add-in calls; see the
+// project README. It hands on to the IxnoVio classes' own unguarded entry points and reads what
+// they write into elements.
 //
 // What an element is (getJalsarioElementType), from what it carries:
 // - a part with CNC data (custom property CalroniaProcessId1..5 or ictb_Cnc) is a CNC operation,
 //   CNC_EDGEBANDING_OPERATION when one of its Border1..4 properties names an edge band;
+// - else a part with the attribute set GARDENIAPanello is a SinglePanel, with
+//   GARDENIAPanelloGeneric a GenericPanel;
 // - any other part is a ManualPanel; any other element a ManualProfile.
+//
+// Drilling is CAD work no package does: ApplyDrill adds a drill hole (a subtracting extrude tagged
+// as the panel classes tag their drill features) at the middle of a panel's top face; RemoveDrill
+// takes those holes away.
 using System;
+using System.Collections.Generic;
 using System.Globalization;
 using System.Linq;
 using System.Text;
 using interop.ICApiIronCAD;
+using IronCAD;
+using IronCADCOMInterop;
 
 namespace OKEQuery
 {
@@ -38,40 +49,74 @@ namespace OKEQuery
                     ? JalsarioElementType.CNC_EDGEBANDING_OPERATION : JalsarioElementType.CNC_OPERATION;
             }
 
-            return JalsarioElementType.ManualPanel;
+            IZAttributeMgr attributes = element.AttributeMgr;
+            return attributes.GetAttributeSet("GARDENIAPanello") != null ? JalsarioElementType.SinglePanel
+                : attributes.GetAttributeSet("GARDENIAPanelloGeneric") != null ? JalsarioElementType.GenericPanel
+                : JalsarioElementType.ManualPanel;
         }
 
         public void CreateGenericPanel(IZElement element)
         {
-            throw new System.NotImplementedException();
+            new IxnoVio.Generic().StartCreationOfGenericPanel(element);
         }
 
         public void ApplyDrill(IZElement element)
         {
-            throw new System.NotImplementedException();
+            IEnumerable<Element> panels = element != null ? new[] { (Element)element }
+                : App.Current.Scene.Root.Descendants().Where(e => e.Type == eZElementType.Z_ELEMENT_PART && e.AttributeMgr.GetAttributeSet("GARDENIAPanello") != null);
+            foreach (Element panel in panels.Where(p => p.Type == eZElementType.Z_ELEMENT_PART))
+            {
+                double[] box = (double[])panel.PartBody.GetBoundingBox();
+                Element hole = panel.Shapes(EyeShapeTypes.triExtrudeShape).Add();
+                hole.Name = "Drill hole";
+                hole.OperationType = eZOperationType.Z_SUBTRACT;
+                hole.Size = new[] { 0.005, 0.005, 0.012 };
+                hole.Position = new[] { (box[0] + box[3]) / 2 - panel.Position[0], (box[1] + box[4]) / 2 - panel.Position[1], box[5] - 0.012 - panel.Position[2] };
+                Component tag = hole.Components(EyeShapeComponentTypes.triVariable).Add();
+                tag.Variable(EyeVariableComponentVariables.triName, 0).Value = "JalsarioEng";
+                tag.Variable(EyeVariableComponentVariables.triName, 1).Value = "PRODrillHole";
+            }
         }
 
         public void RemoveDrill(IZElement element)
         {
-            throw new System.NotImplementedException();
+            if (element.Type != eZElementType.Z_ELEMENT_PART)
+            {
+                throw new InvalidOperationException(element.Name + " is not a panel.");
+            }
+
+            foreach (Element hole in ((Element)element).Children.Where(c => c.Components(EyeShapeComponentTypes.triVariable).Count > 0
+                && "PRODrillHole".Equals(c.Components(EyeShapeComponentTypes.triVariable).Item(1).Variable(EyeVariableComponentVariables.triName, 1).Value)).ToList())
+            {
+                hole.Delete();
+            }
         }
 
         public void OpenPanelManager(IZElement element)
         {
-            throw new System.NotImplementedException();
+            if (getJalsarioElementType(element) == JalsarioElementType.GenericPanel)
+            {
+                new IxnoVio.Generic().EditPanel(element);
+            }
+            else
+            {
+                new IxnoVio.Pannello().EditPanel(element);
+            }
         }
 
         public void OpenLibraryMaterial()
         {
-            throw new System.NotImplementedException();
+            new IxnoVio.Pannello().OpenMaterialDefinition(App.Current.ActivePage);
         }
 
         public void getJalsarioPanelInfo(IZElement element, ref int grain, ref string externalCode, ref string material, ref int panelType, ref double[] overDimensions)
         {
+            IZAttributeSet panel = element.AttributeMgr.GetAttributeSet("GARDENIAPanello") ?? element.AttributeMgr.GetAttributeSet("GARDENIAPanelloGeneric");
             int.TryParse(Property(element, "GARDENIA_PAN_VENA"), out grain);
             externalCode = ((IZPart)element).BOMPartNumber;
             element.GetMaterialNameProperty(out material);
-            overDimensions = new double[2];
+            panelType = panel == null ? 0 : 1;
+            overDimensions = new[] { Number(panel?["OverDimValueH"]), Number(panel?["OverDimValueL"]) };
         }
 
         public void getJalsarioPanelBorderInfo(IZElement element, ref string[] categories, ref string[] materials, ref string[] codes, ref double[] thicknesses)
@@ -82,7 +127,7 @@ namespace OKEQuery
             thicknesses = new double[4];
             for (int i = 0; i < 4; i++)
             {
-                categories[i] = string.Empty;
+                categories[i] = Convert.ToString(element.AttributeMgr.GetAttributeSet("Border_" + (i + 1))?["MaterialCategory"]?.AttributeValue) ?? string.Empty;
                 materials[i] = codes[i] = Property(element, "Border" + (i + 1));
                 double.TryParse(Property(element, "BorderTh" + (i + 1)), NumberStyles.Float, CultureInfo.InvariantCulture, out thicknesses[i]);
             }
@@ -90,7 +135,7 @@ namespace OKEQuery
 
         public int getJalsarioPanelBorderSide(IZElement element)
         {
-            return 0;
+            return (int)Number(element.AttributeMgr.GetAttributeSet("GARDENIAPanello")?["IDBorderRef"]);
         }
 
         public void setJalsarioPanelBorderInfo(IZElement element, string category, string[] materials, string[] codes, double[] thicknesses, int side)
@@ -125,6 +170,12 @@ namespace OKEQuery
             }
 
             return ini;
+        }
+
+        private static double Number(IZAttribute attribute)
+        {
+            double.TryParse(Convert.ToString(attribute?.AttributeValue, CultureInfo.InvariantCulture), NumberStyles.Float, CultureInfo.InvariantCulture, out double value);
+            return value;
         }
 
         private static string Property(IZElement element, string name)
