@@ -63,6 +63,18 @@ namespace IcSolvatia.Tests
         }
 
         [Fact]
+        public void CamExportTagsTheEdgeCodeWithTheFixedToolSequence()
+        {
+            using (var host = new Host())
+            {
+                host.Element("Hinge").Name = "Hinge|FIX_01";
+                host.Click("CamExport", "Left side");
+                string ini = File.ReadAllText(Directory.GetFiles(host.Output, "*.ini", SearchOption.AllDirectories).Single());
+                Assert.Matches(@"OKE_IDCODE=\(EDGES:[^\r\n]*_FIX\)", ini);
+            }
+        }
+
+        [Fact]
         public void CamExportOfAnEmptySceneIsAnError()
         {
             using (var host = new Host())

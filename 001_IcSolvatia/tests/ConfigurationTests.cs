@@ -46,6 +46,18 @@ namespace IcSolvatia.Tests
         }
 
         [Fact]
+        public void AnEmptyToolListGetsTheAutoTool()
+        {
+            ConfigurationLocation location = NewLocation();
+            File.WriteAllText(Path.Combine(location.ConfigurationFolder, "CadToolConfiguration.xml"), "<CadToolConfiguration><CadToolItems /></CadToolConfiguration>");
+
+            var tools = new CadToolConfiguration(location);
+            Assert.True(tools.ReadConfigurationFile());
+            Assert.Equal("AUTO - Auto tooling", Assert.Single(tools.CadToolItems).ToString());
+            Assert.Equal("Red", tools.Color);
+        }
+
+        [Fact]
         public void MalformedFileIsReported()
         {
             ConfigurationLocation location = NewLocation();

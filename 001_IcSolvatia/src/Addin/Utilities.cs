@@ -731,7 +731,7 @@ namespace IcSolvatia.Addin
             // When code is already present, the value is written back unchanged.
             if (!oke_IdCode.Contains(code))
             {
-                oke_IdCode = "(" + oke_IdCode + "_code)";
+                oke_IdCode = "(" + oke_IdCode + "_" + code + ")";
             }
 
             SetCustomParameter(izElement, "OKE_IDCODE", oke_IdCode);

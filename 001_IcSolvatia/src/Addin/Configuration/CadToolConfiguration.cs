@@ -151,6 +151,7 @@ namespace IcSolvatia.Addin.Configuration
             }
             // Saves this instance's fields, so the result depends on whether SetConfiguration ran
             // before this call.
+            SetConfiguration(cadToolConfiguration);
             SaveConfigurationFile();
         }
 
