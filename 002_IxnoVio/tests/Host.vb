@@ -1,5 +1,8 @@
 Imports IronCAD
 
+' Each test's host answers the modal windows of every thread: tests run one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The host stand-in with an empty scene, as the program starts it, and the modal windows the
 ''' code opens answered as a user would (closed, by default) with their texts kept.
