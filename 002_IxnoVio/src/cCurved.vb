@@ -406,6 +406,7 @@ Imports System.Runtime.InteropServices.ComTypes
             GetSizeboxDimension(m_objShapePanel, dTmp1, m_dblL, dTmp2)
             updatePanelParams()
             m_dblS = GetPanelParam_S()
+            m_dblH = calcLengthOfPanel()
             GetPanelData()
             m_cIZPanelElm = XformShapeToIZElement(m_objPartPanel)
             Dim cZPart As interop.ICApiIronCAD.IZPart

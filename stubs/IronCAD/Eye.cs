@@ -93,7 +93,7 @@ namespace IronCAD
     }
 
     /// <summary>One component of a shape; the members a caller uses depend on its type.</summary>
-    public class Component
+    public partial class Component
     {
         private readonly Dictionary<string, Variable> m_Variables = new Dictionary<string, Variable>();
         public readonly List<Curve> CurveList = new List<Curve>();
@@ -119,7 +119,7 @@ namespace IronCAD
             string key = Convert.ToInt32(id) + "/" + Convert.ToInt32(index ?? 0);
             if (!m_Variables.TryGetValue(key, out Variable variable))
             {
-                m_Variables[key] = variable = Bind(Convert.ToInt32(id)) ?? new Variable();
+                m_Variables[key] = variable = Bind(Convert.ToInt32(id)) ?? BindPoint(Convert.ToInt32(id), Convert.ToInt32(index ?? 0)) ?? new Variable();
                 variable.Owner = this;
             }
 
@@ -255,14 +255,14 @@ namespace IronCAD
 
         public object kerneltype { get; set; }
 
-        /// <summary>The components of a type; position, anchor, size box, history, group, profile and sweep always have one.</summary>
+        /// <summary>The components of a type; position, anchor, size box, history, group, profile, sweep and path sweep always have one.</summary>
         public ComponentList Components(EyeShapeComponentTypes type)
         {
             if (!m_Components.TryGetValue(type, out List<Component> list))
             {
                 m_Components[type] = list = new List<Component>();
                 if (new[] { EyeShapeComponentTypes.triPosition, EyeShapeComponentTypes.triAnchor, EyeShapeComponentTypes.triSizeBox, EyeShapeComponentTypes.triHistory,
-                    EyeShapeComponentTypes.triGroup, EyeShapeComponentTypes.triProfile, EyeShapeComponentTypes.triSweep, EyeShapeComponentTypes.triShapeFinish }.Contains(type))
+                    EyeShapeComponentTypes.triGroup, EyeShapeComponentTypes.triProfile, EyeShapeComponentTypes.triSweep, EyeShapeComponentTypes.triShapeFinish, EyeShapeComponentTypes.triPathSweep }.Contains(type))
                 {
                     list.Add(new Component(type, this));
                 }
@@ -300,9 +300,7 @@ namespace IronCAD
             Doc?.Changed();
         }
 
-        public void ResetSizeBox()
-        {
-        }
+        public void ResetSizeBox() => FitSweep();
 
         public void Delete() => RemoveEx(false);
 

@@ -5,12 +5,12 @@ namespace IronCADCOMInterop
     public enum EyeActivatedEditHandles { triNoEditHandles }
     public enum EyeAddOnComponentVariables { triClassID }
     public enum EyeBehaviorComponentVariables { triDoubleClickEvent, triDropEvent, triMoveControl, triUpdateEvent }
-    public enum EyeCurveTypes { triLine, triArc }
+    public enum EyeCurveTypes { triLine = 1, triArc }
     public enum EyeEventActions { triExecuteAddOn }
     public enum EyeHitElementTypes { triElementHitTypeFace, triElementHitTypeEdge }
     public enum EyeMoveBehaviorTypes { triNoMove }
     public enum EyeParameterTypes { triParameterTypeLength }
-    public enum EyePathComponentVariables { triPathX, triPathY }
+    public enum EyePathComponentVariables { triPathX = 1, triPathY }
     public enum EyePositionAndAnchorComponentVariables { triX, triY, triZ, triRotX, triRotY, triRotZ, triRotAngle }
     public enum EyeScalarBTypes { triConstructionGeometry, triInfiniteConstruction, triReferencePath }
     public enum EyeSelectActionType { triSelectOnly }
