@@ -2,9 +2,6 @@ Imports IronCAD
 Imports IronCADCOMInterop
 Imports IxnoVio
 
-' Hosts answer every thread's modal windows (Idle is global under Mono): one test at a time, as in the C# tests.
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 Public Class CurvedTests
 
     ' A curved panel part as the drop makes it (behind the licence check), its arc drawn in the host
