@@ -33,7 +33,12 @@ Partial Public Class Pannello
 
             If Not HasLicense Then MessageBox.Show("LicenseFile is not valid !" + vbCrLf + "Please contact the Technical Support", "Jalsario", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
-        If HasLicense Then
+        If HasLicense Then ApplyBorderOnHit(pDragDropHook)
+    End Sub
+
+    ' After the licence check: the border dialog for the face or edge hit, else the face picking dialog
+    Friend Sub ApplyBorderOnHit(ByVal pDragDropHook As Object)
+            m_objPage = pDragDropHook.Page
             Dim App
             App = pDragDropHook.application
 
@@ -143,7 +148,6 @@ Partial Public Class Pannello
                 ' dialog is open.
                 frmUI.Show(uWindow)
             End If
-        End If
     End Sub
 
 
@@ -166,7 +170,12 @@ Partial Public Class Pannello
 
             If Not HasLicense Then MessageBox.Show("LicenseFile is not valid !" + vbCrLf + "Please contact the Technical Support", "Jalsario", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End If
-        If HasLicense Then
+        If HasLicense Then ApplyCoverOnHit(pDragDropHook)
+    End Sub
+
+    ' After the licence check: the cover dialog for the face or edge hit, else the face picking dialog
+    Friend Sub ApplyCoverOnHit(ByVal pDragDropHook As Object)
+            m_objPage = pDragDropHook.Page
             Dim App
             App = pDragDropHook.application
 
@@ -262,7 +271,6 @@ Partial Public Class Pannello
                 frmUI.ICBaseApp = mApp
                 frmUI.Show(uWindow)
             End If
-        End If
     End Sub
 
 End Class

@@ -93,7 +93,7 @@ namespace IronCAD
     }
 
     /// <summary>One component of a shape; the members a caller uses depend on its type.</summary>
-    public class Component
+    public partial class Component
     {
         private readonly Dictionary<string, Variable> m_Variables = new Dictionary<string, Variable>();
         public readonly List<Curve> CurveList = new List<Curve>();
@@ -476,7 +476,7 @@ namespace IronCAD
         public App Application => m_App;
         public Element Shape => m_App.Scene.Root;
 
-        public ShapeList SelectedItems(EyeSelectedItemsTypes type) => new ShapeList(Shape, null, m_App.Scene.Selection.Selected.ToList());
+        public object SelectedItems(EyeSelectedItemsTypes type) => type == EyeSelectedItemsTypes.triFace ? m_App.Scene.Selection.Faces() : (object)new ShapeList(Shape, null, m_App.Scene.Selection.Selected.ToList());
 
         public void Update() => Shape.Update();
         public void Updatedisplay() => m_App.Scene.Changed();

@@ -69,6 +69,7 @@ namespace IronCAD
             Controls.Add(menu);
             MainMenuStrip = menu;
             m_Tree.NodeMouseClick += (s, e) => Select((Element)e.Node.Tag, ModifierKeys.HasFlag(Keys.Control));
+            m_Tree.NodeMouseClick += (s, e) => m_App.Scene.Selection.Pick((Element)e.Node.Tag, (string)m_DropOn.SelectedItem, ModifierKeys.HasFlag(Keys.Control));
             m_Tree.NodeMouseDoubleClick += (s, e) => Run(() => AddOnShape((Element)e.Node.Tag)?.Raise(EyeBehaviorComponentVariables.triDoubleClickEvent, "DblClick", AddOnShape((Element)e.Node.Tag), 0L, 0L));
             m_Tree.NodeMouseHover += (s, e) => Hover((Element)e.Node.Tag);
             m_UpdateTimer.Tick += (s, e) => UpdateCommands();

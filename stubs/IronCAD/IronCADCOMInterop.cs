@@ -14,7 +14,7 @@ namespace IronCADCOMInterop
     public enum EyePositionAndAnchorComponentVariables { triX, triY, triZ, triRotX, triRotY, triRotZ, triRotAngle }
     public enum EyeScalarBTypes { triConstructionGeometry, triInfiniteConstruction, triReferencePath }
     public enum EyeSelectActionType { triSelectOnly }
-    public enum EyeSelectedItemsTypes { triShape, triTreeShape }
+    public enum EyeSelectedItemsTypes { triShape, triTreeShape, triFace }
     public enum EyeShapeComponentTypes
     {
         triAddOn, triAnchor, triGroup, triHistory, triParameters, triPath, triPathSweep, triPosition,

@@ -119,10 +119,11 @@ namespace IronCAD
             m_Area = area;
         }
 
-        public void GetArea(double dAccuracy, out double pdArea, out double pdError)
+        /// <summary>The accuracy reached, then the area (the callers read the area last).</summary>
+        public void GetArea(double dAccuracy, out double pdAccuracy, out double pdArea)
         {
+            pdAccuracy = dAccuracy;
             pdArea = m_Area;
-            pdError = 0;
         }
     }
 

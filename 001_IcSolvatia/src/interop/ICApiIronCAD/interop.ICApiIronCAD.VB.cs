@@ -75,7 +75,7 @@ namespace interop.ICApiIronCAD
 
     public interface IZFace
     {
-        void GetArea(double dAccuracy, out double pdArea, out double pdError);
+        void GetArea(double dAccuracy, out double pdAccuracy, out double pdArea);
     }
 
     public partial interface IZPart
