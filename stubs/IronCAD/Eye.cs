@@ -474,7 +474,7 @@ namespace IronCAD
         public App Application => m_App;
         public Element Shape => m_App.Scene.Root;
 
-        public ShapeList SelectedItems(EyeSelectedItemsTypes type) => new ShapeList(Shape, null, m_App.Scene.Selection.Selected.ToList());
+        public object SelectedItems(EyeSelectedItemsTypes type) => type == EyeSelectedItemsTypes.triFace ? m_App.Scene.Selection.Faces() : (object)new ShapeList(Shape, null, m_App.Scene.Selection.Selected.ToList());
 
         public void Update() => Shape.Update();
         public void Updatedisplay() => m_App.Scene.Changed();
