@@ -491,7 +491,6 @@ namespace IronCAD
         public string Version => ApplicationVersion;
         public string Value => "IRONCAD";
         public Page ActivePage => new Page(this);
-        public int hwnd => (int)MainFrame.HWND;
         public App ZIronCADApp => this;
         public App Application => this;
 
