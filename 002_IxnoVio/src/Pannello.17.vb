@@ -98,7 +98,14 @@ Partial Public Class Pannello
 		End If
 
 		' Everything below runs only after one of the licence paths succeeded.
-		If bResult Then
+		If bResult Then ChangeMaterialToSelection(pDragDropHook)
+	End Sub
+
+	''' <summary>
+	''' The material change of the selected panels, once the licence is checked.
+	''' </summary>
+	Public Sub ChangeMaterialToSelection(ByVal pDragDropHook As Object)
+		m_objPage = pDragDropHook.Page
 			Dim objApp As Object = pDragDropHook.application
 			Dim objIcadApp As Interop.ICApiIronCAD.IZBaseApp = Nothing
 			' The host may expose either ZIronCADApp or ZInovateApp; each lookup is wrapped so a
@@ -180,7 +187,6 @@ Partial Public Class Pannello
 			Else
 				MessageBox.Show(My.Resources.SN_NOSELECTION, "Jalsario", MessageBoxButtons.OK, MessageBoxIcon.Information)
 			End If
-		End If
 	End Sub
 
 	''' <summary>
