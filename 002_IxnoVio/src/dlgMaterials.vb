@@ -11,7 +11,7 @@ Public Class dlgMaterials
     Friend WithEvents ComboMaterial As New Infragistics.Win.UltraWinEditors.UltraComboEditor With {.Name = "ComboMaterial"}
     Friend WithEvents ComboType As New Infragistics.Win.UltraWinEditors.UltraComboEditor With {.Name = "ComboType"}
     Friend WithEvents ComboS As New ComboBox With {.Name = "ComboS"}
-    Friend GridMaterial As New DataGridView With {.Name = "GridMaterial", .ReadOnly = True, .ColumnCount = 3, .ColumnHeadersVisible = False, .RowHeadersVisible = False, .AllowUserToAddRows = False, .Bounds = New Rectangle(12, 124, 420, 300)}
+    Friend GridMaterial As New DataGridView With {.Name = "GridMaterial", .ReadOnly = True, .ColumnCount = 3, .ColumnHeadersVisible = False, .RowHeadersVisible = False, .AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill, .Bounds = New Rectangle(12, 124, 420, 300)}
 
     Sub New()
         Utils.setActiveLanguage()

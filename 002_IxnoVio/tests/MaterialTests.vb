@@ -1,6 +1,9 @@
 Imports IronCAD
 Imports IxnoVio
 
+' Each test's host answers every modal window open: test classes must not run side by side.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class MaterialTests
 
     Private Const Sec As String = "JalsarioEng-BOMMaterialSetting"
@@ -43,15 +46,15 @@ Public Class MaterialTests
         End Try
     End Function
 
-    ' Oak, type Dark, thickness 27 applied, grain along the depth, then OK or Cancel
-    Private Shared Sub ChooseOak(f As Form, bOk As Boolean, strThickness As String)
+    ' Oak, type Dark, the thickness applied, grain along the depth, then OK (the dialog closed if it stays)
+    Private Shared Sub ChooseOak(f As Form, strThickness As String)
         Ctl(f, "ComboCategory").SelectedItem = "Solid"
         Ctl(f, "ComboMaterial").SelectedIndex = Ctl(f, "ComboMaterial").FindStringExact("Oak")
         Ctl(f, "ComboType").SelectedIndex = 1
         Ctl(f, "ComboS").Text = strThickness
         Ctl(f, "ToggleApplyThickness").Checked = True
         Ctl(f, "ComboGrain").SelectedIndex = 4
-        Ctl(f, If(bOk, "btnOk", "btnCancel")).PerformClick()
+        Ctl(f, "btnOk").PerformClick()
         If f.Visible Then f.Close()
     End Sub
 
@@ -83,7 +86,7 @@ Public Class MaterialTests
     <Fact>
     Public Sub ChangingTheMaterialChangesEverySelectedPanel()
         Using host As New Host()
-            Dim parts = ChangeMaterial(host, Sub(f) Ctl(f, "ToggleDiscard").Checked = True, Sub(f) ChooseOak(f, True, "27"))
+            Dim parts = ChangeMaterial(host, Sub(f) Ctl(f, "ToggleDiscard").Checked = True, Sub(f) ChooseOak(f, "27"))
             For Each part In parts
                 Assert.Equal({"Solid", "Oak", "Dark", "Walnut.png", "20", "2"}, {"MaterialCategory", "Material", "MaterialType", "Texture", "Discard", "GrainDirection"}.Select(Function(n) Attr(part, n)))
                 Assert.Equal(0.027, part.BodySize(0), 6)
@@ -96,13 +99,10 @@ Public Class MaterialTests
     Public Sub TheOverwriteFlagsChosenAreKeptAndRespected()
         Using host As New Host()
             Dim strSaved As String = Nothing
-            Dim parts = ChangeMaterial(host, Sub(f)
-                                                 Ctl(f, "ToggleDiscard").Checked = False
-                                                 Ctl(f, "TogglePrice").Checked = True
-                                             End Sub,
+            Dim parts = ChangeMaterial(host, Sub(f) Ctl(f, "ToggleDiscard").Checked = False,
                                        Sub(f)
                                            strSaved = GetSetting(Sec, "Overwrite", "Discard")
-                                           ChooseOak(f, True, "27")
+                                           ChooseOak(f, "27")
                                        End Sub)
             Assert.Equal("0", strSaved)
             Assert.Equal({"Oak", "10"}, {"Material", "Discard"}.Select(Function(n) Attr(parts(0), n)))
@@ -113,7 +113,7 @@ Public Class MaterialTests
     Public Sub AWrongThicknessIsRefusedAndNothingChanges()
         Using host As New Host()
             Dim parts = ChangeMaterial(host, Sub(f)
-                                             End Sub, Sub(f) ChooseOak(f, True, "x"))
+                                             End Sub, Sub(f) ChooseOak(f, "x"))
             Assert.Contains("WRONG VALUES EDITED", host.All)
             Assert.Equal("Chipboard", Attr(parts(0), "Material"))
         End Using
