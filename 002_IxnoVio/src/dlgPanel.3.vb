@@ -213,10 +213,12 @@ Partial Public Class dlgPanel
             Dim iLeft, iRight As Integer
             .GetLateralEdgeChamfer(iLeft, iRight)
             If ComboEdgeLeft.SelectedIndex <> iLeft Or ComboEdgeRight.SelectedIndex <> iRight Then .SetLateralEdgeChamfer(ComboEdgeLeft.SelectedIndex, ComboEdgeRight.SelectedIndex)
-            'curved panel
+            'curved panel: the arc before the profile is made
+            If ToggleCurved.Checked Then
+                If ComboCurvedMode.SelectedIndex = 1 Then .Radius = Val(ComboVar.Text) Else .CordHeight = Val(ComboVar.Text)
+            End If
             .IsCurvedPanel = ToggleCurved.Checked
             If .IsCurvedPanel Then
-                If ComboCurvedMode.SelectedIndex = 1 Then .Radius = Val(ComboVar.Text) Else .CordHeight = Val(ComboVar.Text)
                 .AngleLat = If(ComboAngleLat.SelectedIndex = 1, -1, 0)
                 .ArcDirection = ComboDirArc.SelectedIndex
             End If

@@ -35,4 +35,41 @@ Public Class PanelDialogTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub AWrongSizeIsRefusedAndCancelChangesNothing()
+        Using host As New Host()
+            Dim part As Element = NewPanel(host)
+            Assert.False(Edit(host, part, Sub(d)
+                                              d.ComboL.Text = "800"
+                                              d.ComboH.Text = "abc"
+                                              d.btnOk.PerformClick()
+                                              d.btnCancel.PerformClick()
+                                          End Sub))
+            Assert.Contains("WRONG VALUES EDITED", host.All)
+            Assert.Equal({0.018, 0.4, 0.6}, part.BodySize.Select(Function(v) Math.Round(v, 6)))
+            Assert.Equal("PB18-White", part.BOMPartNumber)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CurvedPanelAndChamfersAreBuiltAndReadBack()
+        Using host As New Host()
+            Dim part As Element = NewPanel(host)
+            Edit(host, part, Sub(d)
+                                 d.ToggleCurved.Checked = True
+                                 d.ComboVar.Text = "50"
+                                 d.ComboDirArc.SelectedIndex = 1
+                                 d.ComboEdgeTop.SelectedIndex = 2
+                                 d.ComboEdgeLeft.SelectedIndex = 1
+                                 d.btnOk.PerformClick()
+                             End Sub)
+            Dim shown As String = ""
+            Edit(host, part, Sub(d)
+                                 shown = d.ToggleCurved.Checked & "|" & d.ComboVar.Text & "|" & d.ComboDirArc.SelectedIndex & "|" & d.ComboEdgeTop.SelectedIndex & "|" & d.ComboEdgeLeft.SelectedIndex
+                                 d.Close()
+                             End Sub)
+            Assert.Equal("True|50|1|2|1", shown)
+        End Using
+    End Sub
+
 End Class

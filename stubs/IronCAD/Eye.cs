@@ -93,7 +93,7 @@ namespace IronCAD
     }
 
     /// <summary>One component of a shape; the members a caller uses depend on its type.</summary>
-    public class Component
+    public partial class Component
     {
         private readonly Dictionary<string, Variable> m_Variables = new Dictionary<string, Variable>();
         public readonly List<Curve> CurveList = new List<Curve>();
@@ -119,7 +119,7 @@ namespace IronCAD
             string key = Convert.ToInt32(id) + "/" + Convert.ToInt32(index ?? 0);
             if (!m_Variables.TryGetValue(key, out Variable variable))
             {
-                m_Variables[key] = variable = Bind(Convert.ToInt32(id)) ?? new Variable();
+                m_Variables[key] = variable = Bind(Convert.ToInt32(id)) ?? BindPath(Convert.ToInt32(id), Convert.ToInt32(index ?? 0)) ?? new Variable();
                 variable.Owner = this;
             }
 
