@@ -15,6 +15,22 @@ Public Class PanelDialogTests
         Return New Pannello().EditPanel(part)
     End Function
 
+    'the sample data copied to a temp folder that PanelDir points at while a runs
+    Private Shared Sub WithDataCopy(a As Action(Of String))
+        Dim key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Prirevo\JalsarioEng", True)
+        Dim strOld As String = key.GetValue("PanelDir")
+        Dim strDir As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
+        FileIO.FileSystem.CopyDirectory(strOld, strDir)
+        key.SetValue("PanelDir", strDir & "/")
+        Try
+            a(strDir)
+        Finally
+            key.SetValue("PanelDir", strOld)
+            IO.Directory.Delete(strDir, True)
+            SaveSetting("JalsarioEng-ApplyConfig", "Setting", "Panel", 1)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub EditingSizeAndMaterialChangesThePart()
         Using host As New Host()
@@ -69,6 +85,66 @@ Public Class PanelDialogTests
                                  d.Close()
                              End Sub)
             Assert.Equal("True|50|1|2|1", shown)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AConfigurationSavedFromTheDialogIsListedAndApplied()
+        WithDataCopy(Sub(strDir)
+                         Using host As New Host()
+                             Dim node As Infragistics.Win.UltraWinTree.UltraTreeNode = Nothing
+                             Edit(host, NewPanel(host), Sub(d)
+                                                            d.ComboMatTypes.SelectedIndex = d.ComboMatTypes.FindStringExact("Black")
+                                                            d.ComboS.Text = "25"
+                                                            d.tsBtnNewConfig.PerformClick()
+                                                            node = d.TreeConfig.Nodes(0).Nodes("MAT_Chipboard").Nodes.Last()
+                                                            d.Close()
+                                                        End Sub)
+                             Assert.Equal("Chipboard Black 400x600x25", node.Text)
+                             Assert.Contains("<Name>Chipboard Black 400x600x25</Name>", IO.File.ReadAllText(strDir & "/Configurations/Configurations.xml"))
+                             Dim other As Element = NewPanel(host)
+                             Assert.True(New Pannello(other).ApplyConfiguration(Val(node.Key.Substring(2))))
+                             Assert.Equal("Black", other.Material)
+                             Assert.Equal(0.025, Math.Round(other.BodySize(0), 6))
+                         End Using
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ApplySettingsDecideWhatAConfigurationChanges()
+        WithDataCopy(Sub(strDir)
+                         Using host As New Host()
+                             Dim part As Element = NewPanel(host)
+                             Edit(host, part, Sub(d)
+                                                  host.Answer = Sub(f)
+                                                                    If TypeOf f Is dlgApplyConfigSetting Then CType(f, dlgApplyConfigSetting).TogglePanel.Checked = False : CType(f, dlgApplyConfigSetting).btnOk.PerformClick()
+                                                                End Sub
+                                                  d.tsBtnApplySettings.PerformClick()
+                                                  d.ComboMatTypes.SelectedIndex = d.ComboMatTypes.FindStringExact("Black")
+                                                  d.btnApply.PerformClick()
+                                                  d.TreeConfig.Nodes(0).Nodes("MAT_Chipboard").Nodes("ID1").Selected = True
+                                                  d.tsBtnApplyConfig.PerformClick()
+                                                  d.Close()
+                                              End Sub)
+                             Assert.Equal("Black", part.Material)
+                             Assert.Equal("ABS", part.Attributes.Sets("Border_1")("Material").AttributeValue)
+                         End Using
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DisplayConfigurationShowsItsPanelCoversAndBorders()
+        Using host As New Host()
+            Dim grids As String = ""
+            host.Answer = Sub(f)
+                              Dim d As dlgConfigInfo = f
+                              grids = String.Join("|", {d.GridPanel, d.GridCovers, d.GridBorders}.Select(Function(g) String.Join(";", g.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(1).Value))))
+                              f.Close()
+                          End Sub
+            Call New Pannello().DisplayConfiguration(1)
+            Assert.Contains("Chipboard", grids.Split("|"c)(0))
+            Assert.Contains("HPL", grids.Split("|"c)(1))
+            Assert.Contains("ABS", grids.Split("|"c)(2))
         End Using
     End Sub
 
