@@ -64,12 +64,13 @@ Partial Public Class dlgPanel
             For i As Integer = 0 To CheckListDepartment.Items.Count - 1
                 CheckListDepartment.SetItemChecked(i, .Departments IsNot Nothing AndAlso .Departments.Contains(CheckListDepartment.Items(i)))
             Next
+            'custom data: the titles of the data folder with the panel's values
+            Dim cTitles As New Pannello
+            populateCustomNames(cTitles)
             GridCustom.Rows.Clear()
-            If .CustomData IsNot Nothing Then
-                For Each t As tCustomData In .CustomData
-                    If t.strTitle <> "" Then GridCustom.Rows.Add(t.strTitle, t.strValue)
-                Next
-            End If
+            For Each t As tCustomData In If(cTitles.CustomData, {})
+                If t.strTitle <> "" Then GridCustom.Rows.Add(t.strTitle, If(.CustomData, {}).Where(Function(c) c.strTitle = t.strTitle).Select(Function(c) c.strValue).DefaultIfEmpty("_").First())
+            Next
             'chamfers
             ComboEdgeTop.SelectedIndex = .GetUpperEdgeChamfer()
             ComboEdgeBottom.SelectedIndex = .GetBottomEdgeChamfer()
@@ -108,14 +109,13 @@ Partial Public Class dlgPanel
         End With
     End Sub
 
+    'the standard item stands for no category
     Private Sub selectCategory(ByVal cCombo As ComboBox, ByVal strCategory As String)
-        Dim i As Integer = cCombo.FindStringExact(strCategory)
-        cCombo.SelectedIndex = If(strCategory <> "" And i > 0, i, 0)
+        cCombo.SelectedIndex = Math.Max(0, cCombo.FindStringExact(If(strCategory = "", My.Resources.SN_STANDARD, strCategory)))
     End Sub
 
-    'the first item is the standard folder
     Private Function categoryOf(ByVal cCombo As ComboBox) As String
-        Return If(cCombo.SelectedIndex > 0, cCombo.Text, "")
+        Return If(cCombo.Text = My.Resources.SN_STANDARD, "", cCombo.Text)
     End Function
 
     Private Sub ComboMatCategory_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboMatCategory.SelectedIndexChanged

@@ -17,7 +17,7 @@ Public Class PanelDialogTests
 
     'the sample data copied to a temp folder that PanelDir points at while a runs
     Private Shared Sub WithDataCopy(a As Action(Of String))
-        Dim key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Prirevo\JalsarioEng", True)
+        Dim key = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng\\", True)
         Dim strOld As String = key.GetValue("PanelDir")
         Dim strDir As String = IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())
         FileIO.FileSystem.CopyDirectory(strOld, strDir)
@@ -101,7 +101,9 @@ Public Class PanelDialogTests
                                                             d.Close()
                                                         End Sub)
                              Assert.Equal("Chipboard Black 400x600x25", node.Text)
-                             Assert.Contains("<Name>Chipboard Black 400x600x25</Name>", IO.File.ReadAllText(strDir & "/Configurations/Configurations.xml"))
+                             Dim strXml As String = IO.File.ReadAllText(strDir & "/Configurations/Configurations.xml")
+                             Assert.Contains("<Name>Chipboard Black 400x600x25</Name>", strXml)
+                             Assert.Contains("<UnitPrice>12.8</UnitPrice>", strXml)
                              Dim other As Element = NewPanel(host)
                              Assert.True(New Pannello(other).ApplyConfiguration(Val(node.Key.Substring(2))))
                              Assert.Equal("Black", other.Material)
