@@ -80,7 +80,7 @@ Partial Public Class dlgPanel
             ComboEdgeRight.SelectedIndex = iRight
             'curved panel
             ToggleCurved.Checked = .IsCurvedPanel
-            GroupCurvedPanel.Enabled = .IsCurvedPanel
+            ToggleCurved_CheckedChanged(Nothing, Nothing)
             ComboCurvedMode.SelectedIndex = 0
             ComboVar.Text = Math.Round(.CordHeight, 3)
             ComboAngleLat.SelectedIndex = If(.AngleLat = -1, 1, 0)
@@ -145,7 +145,9 @@ Partial Public Class dlgPanel
     End Sub
 
     Private Sub ToggleCurved_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToggleCurved.CheckedChanged
-        GroupCurvedPanel.Enabled = ToggleCurved.Checked
+        For Each c As Control In {ComboVar, ComboCurvedMode, ComboDirArc, ComboAngleLat}
+            c.Enabled = ToggleCurved.Checked
+        Next
     End Sub
 
     Private Sub ComboCurvedMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboCurvedMode.SelectedIndexChanged

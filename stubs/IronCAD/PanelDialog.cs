@@ -11,6 +11,24 @@ namespace IronCAD
         public int hwnd => (int)MainFrame.HWND;
     }
 
+    public partial class Element
+    {
+        /// <summary>A copy of the shape (size, place, finish) beside it, under the same parent.</summary>
+        public Element Copy(object options = null)
+        {
+            Element copy = new Element(Type, Name);
+            Size.CopyTo(copy.Size, 0);
+            Position.CopyTo(copy.Position, 0);
+            copy.Finish.Copy(Finish);
+            return Parent.Add(copy);
+        }
+
+        /// <summary>Copies are independent here: there is no link to break.</summary>
+        public void unlink()
+        {
+        }
+    }
+
     public partial class Component
     {
         /// <summary>A path's vertex coordinates (1: x, 2: y; index 0 the start point, i the end of
@@ -29,6 +47,28 @@ namespace IronCAD
                 v => { double[] p = Vertex(index); if (p != null) p[id - 1] = Convert.ToDouble(v, CultureInfo.InvariantCulture); });
         }
 
+        /// <summary>A shape-finish component's finish: the shape's own.</summary>
+        public ShapeFinish SurfaceFinish => new ShapeFinish(Shape.Finish);
+
         private double[] Vertex(int index) => index == 0 ? Start : index <= CurveList.Count ? CurveList[index - 1].End : null;
+    }
+
+    /// <summary>The shape view of a surface finish: its colour as the shape view counts it (0xBBGGRR).</summary>
+    public class ShapeFinish
+    {
+        private readonly SurfaceFinish m_Finish;
+
+        public ShapeFinish(SurfaceFinish finish)
+        {
+            m_Finish = finish;
+        }
+
+        public int SurfaceColor
+        {
+            get => Swap(m_Finish.Color);
+            set => m_Finish.Color = Swap(value);
+        }
+
+        private static int Swap(int c) => ((c & 0xFF) << 16) | (c & 0xFF00) | ((c >> 16) & 0xFF);
     }
 }
