@@ -1,6 +1,9 @@
 Imports IronCAD
 Imports IxnoVio
 
+'the dialogs of one test must not be answered by another's host: tests run one at a time
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class PanelDialogTests
 
     Private Shared Function NewPanel(host As Host) As Element
@@ -108,6 +111,13 @@ Public Class PanelDialogTests
                              Assert.True(New Pannello(other).ApplyConfiguration(Val(node.Key.Substring(2))))
                              Assert.Equal("Black", other.Material)
                              Assert.Equal(0.025, Math.Round(other.BodySize(0), 6))
+                             Edit(host, other, Sub(d)
+                                                   host.Answer = Sub(f) f.DialogResult = DialogResult.Yes
+                                                   d.TreeConfig.GetNodeByKey(node.Key).Selected = True
+                                                   d.tsBtnDeleteConfig.PerformClick()
+                                                   d.Close()
+                                               End Sub)
+                             Assert.DoesNotContain("Chipboard Black", IO.File.ReadAllText(strDir & "/Configurations/Configurations.xml"))
                          End Using
                      End Sub)
     End Sub
