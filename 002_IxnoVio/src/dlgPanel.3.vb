@@ -11,6 +11,8 @@ Partial Public Class dlgPanel
 
     Private Sub dlgPanel_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         m_bOnInit = True
+        'OK closes only when the values are taken
+        btnOk.DialogResult = DialogResult.None
         Dim arrOverdim() As Object = {My.Resources.SN_OVERDIM0, My.Resources.SN_OVERDIM1, My.Resources.SN_OVERDIM2}
         For Each c As ComboBox In {ComboMaggH, ComboMaggL, ComboMaggS, ComboMaggHCover, ComboMaggLCover, ComboMaggSCover, ComboMaggHBorder, ComboMaggLBorder, ComboMaggSBorder}
             c.Items.AddRange(arrOverdim)
@@ -61,9 +63,7 @@ Partial Public Class dlgPanel
             toggleApplyTexture.Checked = .ApplyTexture
             showMaterialData(m_cPanel)
             ComboCategory.SelectedIndex = ComboCategory.FindStringExact(.Category)
-            For i As Integer = 0 To CheckListDepartment.Items.Count - 1
-                CheckListDepartment.SetItemChecked(i, .Departments IsNot Nothing AndAlso .Departments.Contains(CheckListDepartment.Items(i)))
-            Next
+            checkItems(CheckListDepartment, .Departments)
             'custom data: the titles of the data folder with the panel's values
             Dim cTitles As New Pannello
             populateCustomNames(cTitles)
@@ -321,6 +321,7 @@ Partial Public Class dlgPanel
                 txtDiscardCover.Text = .Discard
                 ComboCoverPos.Text = .PositionNote
                 ToggleCoverRef.Checked = (m_cPanel.RefCover = iCover + 1)
+                checkItems(CheckListTreatmentCover, .Treatments)
             End With
             m_cPanel.HilightSelectedCover(iCover)
         End If
@@ -350,11 +351,22 @@ Partial Public Class dlgPanel
                 ComboEndMode.SelectedIndex = .EndPlaceMode
                 ComboBorderPos.Text = .PositionNote
                 ToggleBorderRef.Checked = (m_cPanel.RefBorder = iBorder + 1)
+                checkItems(CheckListTreatmentBorder, .Treatments)
             End With
             m_cPanel.HilightSelectedBorder(iBorder)
         End If
         m_bDontUpdateCover = False
         m_bDontUpdateBorder = False
+    End Sub
+
+    Private Sub checkItems(ByVal cList As CheckedListBox, ByVal arrItems() As String)
+        For i As Integer = 0 To cList.Items.Count - 1
+            cList.SetItemChecked(i, arrItems IsNot Nothing AndAlso arrItems.Contains(cList.Items(i)))
+        Next
+    End Sub
+
+    Private Sub btnTurnCoverTexture_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTurnCoverTexture.Click
+        If selectedIndex("C") >= 0 Then m_cPanel(selectedIndex("C")).RotateTexture()
     End Sub
 
     'value in the list, or shown in its text box when not there
@@ -371,8 +383,8 @@ Partial Public Class dlgPanel
         With m_cPanel(iCover)
             .IsActive = OptCoverOn.Checked
             .MaterialCategory = categoryOf(ComboCatMatCover)
-            .Materiale = If(txtMaterialCover.Visible, txtMaterialCover.Text, ComboMaterialCover.Text)
-            .MaterialType = If(txtMatTypesCover.Visible, txtMatTypesCover.Text, ComboMatTypesCover.Text)
+            .Materiale = If(ComboMaterialCover.SelectedIndex < 0, txtMaterialCover.Text, ComboMaterialCover.Text)
+            .MaterialType = If(ComboMatTypesCover.SelectedIndex < 0, txtMatTypesCover.Text, ComboMatTypesCover.Text)
             .Thickness = Val(ComboSCover.Text)
             If ComboGrainCover.SelectedIndex <> .GrainDirection Then .GrainDirection = ComboGrainCover.SelectedIndex
             .IsInAddiction = ToggleIsCoverInAddiction.Checked
@@ -386,6 +398,8 @@ Partial Public Class dlgPanel
             .UnitPrice = Val(txtPriceCover.Text)
             .Discard = Val(txtDiscardCover.Text)
             .PositionNote = ComboCoverPos.Text
+            .Treatments = CheckListTreatmentCover.CheckedItems.Cast(Of String).ToArray()
+            If ToggleApplyToAllCovers.Checked Then .CopyInfo(m_cPanel(1 - iCover))
         End With
     End Sub
 
@@ -396,8 +410,8 @@ Partial Public Class dlgPanel
         With m_cPanel.Borders(iBorder)
             .IsActive = OptBorderOn.Checked
             .MaterialCategory = categoryOf(ComboCatMatBorder)
-            .Materiale = If(txtMaterialBorder.Visible, txtMaterialBorder.Text, ComboMaterialBorder.Text)
-            .MaterialType = If(txtMatTypesBorder.Visible, txtMatTypesBorder.Text, ComboMatTypesBorder.Text)
+            .Materiale = If(ComboMaterialBorder.SelectedIndex < 0, txtMaterialBorder.Text, ComboMaterialBorder.Text)
+            .MaterialType = If(ComboMatTypesBorder.SelectedIndex < 0, txtMatTypesBorder.Text, ComboMatTypesBorder.Text)
             .Thickness = Val(ComboSBorder.Text)
             .IsInAddiction = ToggleIsBorderInAddiction.Checked
             .Order = Val(ComboOrder.Text)
@@ -413,7 +427,13 @@ Partial Public Class dlgPanel
             .StartPlaceMode = ComboStartMode.SelectedIndex
             .EndPlaceMode = ComboEndMode.SelectedIndex
             .PositionNote = ComboBorderPos.Text
+            .Treatments = CheckListTreatmentBorder.CheckedItems.Cast(Of String).ToArray()
         End With
+        If ToggleApplyToAllBorders.Checked Then
+            For i As Integer = 0 To m_cPanel.BordersCount - 2
+                If i <> iBorder Then m_cPanel.Borders(iBorder).CopyInfo(m_cPanel.Borders(i))
+            Next
+        End If
     End Sub
 
     Private Sub ComboCatMatCover_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboCatMatCover.SelectedIndexChanged
@@ -422,7 +442,6 @@ Partial Public Class dlgPanel
 
     Private Sub ComboMaterialCover_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboMaterialCover.ValueChanged
         If m_bDontUpdateCover Then Exit Sub
-        txtMaterialCover.Visible = False
         populateComboTypesCover(categoryOf(ComboCatMatCover), ComboMaterialCover.Text, ComboMatTypesCover)
         populateComboCoverS(categoryOf(ComboCatMatCover), ComboMaterialCover.Text, ComboSCover)
     End Sub
@@ -433,9 +452,16 @@ Partial Public Class dlgPanel
 
     Private Sub ComboMaterialBorder_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboMaterialBorder.ValueChanged
         If m_bDontUpdateBorder Then Exit Sub
-        txtMaterialBorder.Visible = False
         populateComboTypesBorder(categoryOf(ComboCatMatBorder), ComboMaterialBorder.Text, ComboMatTypesBorder)
         populateComboBorderS(categoryOf(ComboCatMatBorder), ComboMaterialBorder.Text, ComboSBorder)
+    End Sub
+
+    'a value chosen from a list hides its free text
+    Private Sub ComboCoverBorder_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboMaterialCover.ValueChanged, ComboMatTypesCover.ValueChanged, ComboMaterialBorder.ValueChanged, ComboMatTypesBorder.ValueChanged
+        txtMaterialCover.Visible = ComboMaterialCover.SelectedIndex < 0
+        txtMatTypesCover.Visible = ComboMatTypesCover.SelectedIndex < 0
+        txtMaterialBorder.Visible = ComboMaterialBorder.SelectedIndex < 0
+        txtMatTypesBorder.Visible = ComboMatTypesBorder.SelectedIndex < 0
     End Sub
 
     Private Sub ToggleCoverRef_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToggleCoverRef.CheckedChanged

@@ -71,6 +71,22 @@ Public Class PanelDialogTests
     End Sub
 
     <Fact>
+    Public Sub ABorderSetForAllEdgesIsWrittenOnOk()
+        Using host As New Host()
+            Dim part As Element = NewPanel(host)
+            Edit(host, part, Sub(d)
+                                 d.TreePanel.Nodes(0).Nodes("B0").Selected = True
+                                 d.OptBorderOn.Checked = True
+                                 d.ComboMaterialBorder.SelectedIndex = d.ComboMaterialBorder.FindStringExact("ABS")
+                                 d.ComboMatTypesBorder.SelectedIndex = d.ComboMatTypesBorder.FindStringExact("White")
+                                 d.ToggleApplyToAllBorders.Checked = True
+                                 d.btnOk.PerformClick()
+                             End Sub)
+            Assert.Equal({"White", "White", "White", "White"}, {1, 2, 3, 4}.Select(Function(i) part.Properties.GetValueByName("Border" & i).ToString()))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CurvedPanelAndChamfersAreBuiltAndReadBack()
         Using host As New Host()
             Dim part As Element = NewPanel(host)
