@@ -13,6 +13,8 @@ Partial Public Class dlgPanel
         m_bOnInit = True
         'OK closes only when the values are taken
         btnOk.DialogResult = DialogResult.None
+        Me.Top = Val(GetSetting("JalsarioEng-Panel", "Dialog", "Top", Me.Top))
+        Me.Left = Val(GetSetting("JalsarioEng-Panel", "Dialog", "Left", Me.Left))
         Dim arrOverdim() As Object = {My.Resources.SN_OVERDIM0, My.Resources.SN_OVERDIM1, My.Resources.SN_OVERDIM2}
         For Each c As ComboBox In {ComboMaggH, ComboMaggL, ComboMaggS, ComboMaggHCover, ComboMaggLCover, ComboMaggSCover, ComboMaggHBorder, ComboMaggLBorder, ComboMaggSBorder}
             c.Items.AddRange(arrOverdim)
@@ -254,6 +256,8 @@ Partial Public Class dlgPanel
     End Sub
 
     Private Sub dlgPanel_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        SaveSetting("JalsarioEng-Panel", "Dialog", "Top", Me.Top)
+        SaveSetting("JalsarioEng-Panel", "Dialog", "Left", Me.Left)
         m_cPanel.TerminateClass(m_bOnEdit)
     End Sub
 
@@ -454,6 +458,12 @@ Partial Public Class dlgPanel
         If m_bDontUpdateBorder Then Exit Sub
         populateComboTypesBorder(categoryOf(ComboCatMatBorder), ComboMaterialBorder.Text, ComboMatTypesBorder)
         populateComboBorderS(categoryOf(ComboCatMatBorder), ComboMaterialBorder.Text, ComboSBorder)
+    End Sub
+
+    'border end previews
+    Private Sub ComboPlaceMode_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboStartMode.SelectedIndexChanged, ComboEndMode.SelectedIndexChanged
+        If ComboEndMode.SelectedIndex >= 0 Then PicPreviewBorderUp.Image = My.Resources.ResourceManager.GetObject("bordo_sup_0" & ComboEndMode.SelectedIndex)
+        If ComboStartMode.SelectedIndex >= 0 Then PicPreviewBorderDown.Image = My.Resources.ResourceManager.GetObject("bordo_inf_0" & ComboStartMode.SelectedIndex)
     End Sub
 
     'a value chosen from a list hides its free text
