@@ -50,6 +50,7 @@ Public Class PanelDialogTests
             Assert.Equal("PB18-Black", part.BOMPartNumber)
             Assert.Equal("Chipboard Black 400x500x18", part.BOMDescription)
             Assert.Equal("Black", part.Material)
+            Assert.Equal("Black", part.Attributes.Sets("GARDENIAPanello")("MaterialType").AttributeValue)
             Assert.Equal("500", part.Properties.GetValueByName("GARDENIA_PAN_L").ToString())
         End Using
     End Sub
