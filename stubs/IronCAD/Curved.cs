@@ -16,17 +16,6 @@ namespace IronCAD
 
         public void AddFilletAt(int vertex, double radius) => Fillets[vertex] = radius;
 
-        /// <summary>Path variables: 1 and 2 are x and y of vertex i (0 the start, i the end of curve i), 9 the ratio of arc i (bulge height / chord, signed).</summary>
-        private Variable BindPoint(int id, int i)
-        {
-            Func<object, double> number = v => Convert.ToDouble(v, CultureInfo.InvariantCulture);
-            if (Type != EyeShapeComponentTypes.triPath) return null;
-            if (id == 9) return new Variable(() => CurveList[i - 1].Bulge, v => CurveList[i - 1].Bulge = number(v));
-            if (id != (int)EyePathComponentVariables.triPathX && id != (int)EyePathComponentVariables.triPathY) return null;
-            int axis = id - (int)EyePathComponentVariables.triPathX;
-            return new Variable(() => (i == 0 ? Start : CurveList[i - 1].End)[axis], v => (i == 0 ? Start : CurveList[i - 1].End)[axis] = number(v));
-        }
-
         /// <summary>The path's points in its profile's plane, arcs by 16 points.</summary>
         public IEnumerable<double[]> Points()
         {

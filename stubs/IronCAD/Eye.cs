@@ -119,7 +119,7 @@ namespace IronCAD
             string key = Convert.ToInt32(id) + "/" + Convert.ToInt32(index ?? 0);
             if (!m_Variables.TryGetValue(key, out Variable variable))
             {
-                m_Variables[key] = variable = Bind(Convert.ToInt32(id)) ?? BindPoint(Convert.ToInt32(id), Convert.ToInt32(index ?? 0)) ?? new Variable();
+                m_Variables[key] = variable = Bind(Convert.ToInt32(id)) ?? BindPath(Convert.ToInt32(id), Convert.ToInt32(index ?? 0)) ?? new Variable();
                 variable.Owner = this;
             }
 
