@@ -12,7 +12,7 @@ Partial Public Class dlgGeneric
     Private WithEvents ComboMaterialBorder As Infragistics.Win.UltraWinEditors.UltraComboEditor
     Private WithEvents ComboMatTypesBorder As Infragistics.Win.UltraWinEditors.UltraComboEditor
 
-    Private Sub txtMaggLBorder_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtMaggLBorder_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtMaggLBorder.Validating
 
 
         If TreePanel.SelectedNodes.Count > 0 Then
@@ -59,7 +59,7 @@ Partial Public Class dlgGeneric
 
     End Sub
 
-    Private Sub txtMaggSBorder_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub txtMaggSBorder_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtMaggSBorder.Validating
 
         If TreePanel.SelectedNodes.Count > 0 Then
             Dim node As UltraTreeNode
@@ -93,7 +93,7 @@ Partial Public Class dlgGeneric
     End Sub
 
  
-    Private Sub ComboBorderPos_validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub ComboBorderPos_validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ComboBorderPos.Validating
         ' Validation can fire before a panel is assigned, so there is nothing to write to yet.
         If m_cPanel Is Nothing Then Exit Sub
         If TreePanel.SelectedNodes.Count > 0 Then
@@ -171,7 +171,7 @@ Partial Public Class dlgGeneric
 
         Me.m_bDontUpdateCover = False
     End Sub
-    Private Sub ToggleCoverRef_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToggleCoverRef_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToggleCoverRef.CheckedChanged
         If m_bDontUpdateCover Then Exit Sub
 
         Try
@@ -324,7 +324,7 @@ Partial Public Class dlgGeneric
 
         Me.m_bDontUpdateBorder = False
     End Sub
-    Private Sub ToggleBorderRef_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ToggleBorderRef_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToggleBorderRef.CheckedChanged
 
         If m_bDontUpdateBorder Then Exit Sub
 
@@ -354,11 +354,12 @@ Partial Public Class dlgGeneric
         End Try
 
     End Sub
-    Private Sub ComboCategory_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboCategory_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboCategory.SelectedIndexChanged
         ' The category is taken from the list item as text.
         m_cPanel.Category = CStr(ComboCategory.SelectedItem)
     End Sub
-    Private Sub ComboMaterial_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboMaterial_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboMaterial.ValueChanged
+        If Not OnInit() Then ShowMaterial(True)
     End Sub
 
 End Class

@@ -1,0 +1,43 @@
+Imports interop.ICApiIronCAD
+Imports IronCAD
+Imports IxnoVio
+
+Public Class GenericTests
+
+    Private Shared Function NewPart(host As Host, name As String) As Element
+        Dim part As Element = host.App.Scene.Root.Add(New Element(eZElementType.Z_ELEMENT_PART, name))
+        part.Add(New Element(eZElementType.Z_ELEMENT_FEATURE_EXTRUDE, "Body") With {.Size = {0.716, 0.596, 0.019}})
+        Return part
+    End Function
+
+    Private Shared Sub Create(host As Host, part As Element)
+        host.Answer = Sub(f)
+                          Dim d As dlgGeneric = f
+                          d.ComboMatCategory.SelectedItem = "Boards"
+                          d.ComboMaterial.SelectedIndex = d.ComboMaterial.FindStringExact("Chipboard")
+                          d.ComboMatTypes.SelectedIndex = d.ComboMatTypes.FindStringExact("Grey")
+                          d.toggleApplyTexture.Checked = True
+                          d.ComboCategory.SelectedItem = "Front"
+                          d.btnOk.PerformClick()
+                      End Sub
+        Call New Generic().StartCreationOfGenericPanel(part)
+    End Sub
+
+    <Fact>
+    Public Sub StartCreationMakesAPartAGenericPanel()
+        Using host As New Host()
+            Dim part As Element = NewPart(host, "Door")
+            Create(host, part)
+            Dim attrs = part.Attributes.Sets("GARDENIAPanelloGeneric")
+            Assert.Equal("Chipboard", attrs("Material").AttributeValue)
+            Assert.Equal("Grey", attrs("MaterialType").AttributeValue)
+            Assert.Equal("Grey.png", attrs("Texture").AttributeValue)
+            Assert.Equal("PB19-Grey", part.BOMPartNumber)
+            Assert.Equal("Chipboard", part.Material)
+            Assert.Equal("{77311BFB-70FD-4de1-B007-D6FE770F5D6F}", part.Components(IronCADCOMInterop.EyeShapeComponentTypes.triAddOn).Item(1).Variable(IronCADCOMInterop.EyeAddOnComponentVariables.triClassID).Value)
+            Assert.Equal("Front", part.Properties.GetValueByName("CATEGORY"))
+            Assert.Single(host.Texts)
+        End Using
+    End Sub
+
+End Class
