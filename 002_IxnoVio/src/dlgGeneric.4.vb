@@ -18,6 +18,7 @@ Partial Public Class dlgGeneric
         populateComboMaterialCategories(ComboMatBorderCategory, 2)
         populateCategoryCombo(ComboCategory)
         populateDepartmentsList(CheckListDepartment)
+        populateComboMaterialsCover("", ComboMaterialCover)
         populateComboPositionNames(ComboCoverPos)
         populateComboPositionNames(ComboBorderPos)
 
@@ -169,8 +170,15 @@ Partial Public Class dlgGeneric
 
     Private Sub OptCoverOn_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles OptCoverOn.CheckedChanged
         If OnInit() Or m_bDontUpdateCover Or SelectedKind() <> "C" Then Exit Sub
-        m_cPanel(SelectedID()).IsActive = OptCoverOn.Checked
-        If ToggleApplyToAllCovers.Checked Then m_cPanel(1 - SelectedID()).IsActive = OptCoverOn.Checked
+        For Each i As Integer In If(ToggleApplyToAllCovers.Checked, {0, 1}, {SelectedID()})
+            m_cPanel(i).IsActive = OptCoverOn.Checked
+            'a cover switched on without a material takes the first of the list
+            If OptCoverOn.Checked And m_cPanel(i).Materiale = "" And ComboMaterialCover.Items.Count > 0 Then
+                m_cPanel(i).MaterialCategory = ""
+                m_cPanel(i).Materiale = ComboMaterialCover.Items(0).DataValue
+                populateCoverInformations("", m_cPanel(i).Materiale, m_cPanel(i))
+            End If
+        Next
         updateCoverInfo(SelectedID())
     End Sub
 

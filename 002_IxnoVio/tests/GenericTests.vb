@@ -40,4 +40,35 @@ Public Class GenericTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub EditPanelShowsAndWritesBackTheGenericPanel()
+        Using host As New Host()
+            Dim part As Element = NewPart(host, "Door")
+            Create(host, part)
+            Dim shown As String = ""
+            host.Answer = Sub(f)
+                              Dim d As dlgGeneric = f
+                              shown = d.ComboMaterial.Text & "|" & d.ComboMatTypes.Text & "|" & d.txtL.Text & "|" & d.TreePanel.Nodes(0).Nodes.Count
+                              d.ComboMaggH.SelectedIndex = 1
+                              d.txtMaggH.Text = "5"
+                              d.OptGrainDirL.Checked = True
+                              d.ComboUnitPanel.SelectedIndex = 1
+                              d.TreePanel.Nodes(0).Nodes(0).Selected = True
+                              d.OptCoverOn.Checked = True
+                              d.TreePanel.Nodes(0).Nodes(2).Selected = True
+                              d.txtMaggLBorder.Text = "2"
+                              d.btnOk.PerformClick()
+                          End Sub
+            Call New Generic().EditPanel(part)
+            Assert.Equal("Chipboard|Grey|716|6", shown)
+            Dim attrs = part.Attributes.Sets("GARDENIAPanelloGeneric")
+            Assert.Equal(1, attrs("OverDimOptionH").AttributeValue)
+            Assert.Equal("5", attrs("OverDimValueH").AttributeValue)
+            Assert.Equal(2, attrs("GrainDirection").AttributeValue)
+            Assert.Equal(1, attrs("UnitOfMeasure").AttributeValue)
+            Assert.Equal(True, part.Attributes.Sets("Cover_0")("IsActive").AttributeValue)
+            Assert.Equal("2", part.Attributes.Sets("Border_1")("OveridimL").AttributeValue)
+        End Using
+    End Sub
+
 End Class
