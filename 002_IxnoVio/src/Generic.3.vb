@@ -174,6 +174,9 @@ Partial Public Class Generic
                         If (dblD2 > m_dblS And dblD2 < m_dblL) Then m_dblH = dblD2
                         If (dblD3 > m_dblS And dblD3 < m_dblL) Then m_dblH = dblD3
                         If (m_dblH = 0) Then m_dblH = m_dblL
+                        'code and description with this part's sizes
+                        CodeExpression = m_strCodeExpression
+                        DescrExpression = m_strDescrExpression
 
                         'Added Covers and Borders if exists, the are pointed as the last children in the part
                         GetPanelCoverBorderInfo(False)

@@ -71,4 +71,25 @@ Public Class GenericTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SeveralSelectedPartsBecomeGenericPanels()
+        Using host As New Host()
+            Dim parts As Element() = {NewPart(host, "Door"), NewPart(host, "Side")}
+            host.App.Scene.Selection.Selected.AddRange(parts)
+            host.Answer = Sub(f)
+                              Dim d As dlgGenericBySelection = f
+                              d.ComboMatCategory.SelectedItem = "Boards"
+                              d.ComboMatTypes.SelectedIndex = d.ComboMatTypes.FindStringExact("White")
+                              d.toggleApplyTexture.Checked = True
+                              d.btnOk.PerformClick()
+                          End Sub
+            Dim g As New Generic() With {.ICPage = host.Page}
+            Call New dlgGenericBySelection() With {.OKEPanel = g}.ShowDialog()
+            For Each part As Element In parts
+                Assert.Equal("White", part.Attributes.Sets("GARDENIAPanelloGeneric")("MaterialType").AttributeValue)
+                Assert.Equal("PB19-White", part.BOMPartNumber)
+            Next
+        End Using
+    End Sub
+
 End Class
