@@ -72,6 +72,27 @@ Public Class GenericTests
     End Sub
 
     <Fact>
+    Public Sub AWrongOverDimensionIsRefusedAndCancelChangesNothing()
+        Using host As New Host()
+            Dim part As Element = NewPart(host, "Door")
+            Create(host, part)
+            host.Answer = Sub(f)
+                              Dim d As dlgGeneric = TryCast(f, dlgGeneric)
+                              If d Is Nothing Then f.Close() : Return
+                              d.txtMaggH.Text = "five mm"
+                              d.OptGrainDirH.Checked = True
+                              d.btnOk.PerformClick()
+                              d.btnCancel.PerformClick()
+                          End Sub
+            Call New Generic().EditPanel(part)
+            Assert.Contains("WRONG VALUES EDITED", host.All)
+            Dim attrs = part.Attributes.Sets("GARDENIAPanelloGeneric")
+            Assert.Equal("0", attrs("OverDimValueH").AttributeValue)
+            Assert.Equal(0, attrs("GrainDirection").AttributeValue)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SeveralSelectedPartsBecomeGenericPanels()
         Using host As New Host()
             Dim parts As Element() = {NewPart(host, "Door"), NewPart(host, "Side")}
