@@ -2,6 +2,9 @@ Imports interop.ICApiIronCAD
 Imports IronCAD
 Imports IxnoVio
 
+' The hosts' modal-window answers are process-wide (Application.Idle): test classes must not run at the same time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class GenericTests
 
     Private Shared Function NewPart(host As Host, name As String) As Element
