@@ -24,11 +24,19 @@ namespace IcSolvatia.Tests
         }
 
         [Fact]
-        public void ConvertToPanelOpensTheGenericPanelDialogForThePart()
+        public void ConvertToPanelMakesThePartAGenericPanel()
         {
             using (var host = new Host())
             {
+                host.Dialogs.Answer = form => ((Button)form.Controls.Find("btnOk", true).Single()).PerformClick();
                 host.Click("ConvertToPanel", "Door");
+                Assert.Contains("dlgGeneric", host.Dialogs.All);
+                Assert.NotNull(host.Element("Door").Attributes.GetAttributeSet("GARDENIAPanelloGeneric"));
+                Assert.NotEqual("", host.Element("Door").BOMPartNumber);
+
+                host.Dialogs.Texts.Clear();
+                host.Dialogs.Answer = form => form.Close();
+                host.Click("PanelManager", "Door");
                 Assert.Contains("dlgGeneric", host.Dialogs.All);
             }
         }
