@@ -104,7 +104,7 @@ Partial Public Class Pannello
 	''' <summary>
 	''' The material change of the selected panels, once the licence is checked.
 	''' </summary>
-	Public Sub ChangeMaterialToSelection(ByVal pDragDropHook As Object)
+	Friend Sub ChangeMaterialToSelection(ByVal pDragDropHook As Object)
 		m_objPage = pDragDropHook.Page
 			Dim objApp As Object = pDragDropHook.application
 			Dim objIcadApp As Interop.ICApiIronCAD.IZBaseApp = Nothing
