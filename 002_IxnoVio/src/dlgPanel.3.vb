@@ -542,4 +542,17 @@ Partial Public Class dlgPanel
 
 #End Region
 
+    ' As in dlgGeneric: the grain turns between the panel's two directions.
+    Private Sub btnTurnTexture_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnTurnTexture.Click
+        If OptGrainDirH.Checked Then
+            OptGrainDirL.Checked = True
+        ElseIf OptGrainDirL.Checked Then
+            OptGrainDirH.Checked = True
+        End If
+    End Sub
+
+    Private Sub btnInfo_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnInfo.Click
+        MessageBox.Show(m_cPanel.PartNumber & vbCrLf & m_cPanel.Description & vbCrLf & My.Resources.SN_PRICE & ": " & m_cPanel.GetTotalPrice(), Me.Text)
+    End Sub
+
 End Class
