@@ -26,6 +26,24 @@ Public Class PanelTests
     End Sub
 
     <Fact>
+    Public Sub TheOtherCreationEntryPointsMakePanelParts()
+        Using host As New Host()
+            Dim parts As New List(Of Element) From {
+                New Pannello().CreateNewPanelPartWithoutAssembly(host.Page.Shape, 600, 400, 18, False, False, "Boards", "Chipboard", "White"),
+                New Pannello().CreateNewPanelPartAngular(host.Page.Shape, 600, 400, 18, False, "Boards", "Chipboard", "White"),
+                New Pannello().CreateNewPanelPartAngular1(host.Page.Shape, 600, 400, 18, False, 1L),
+                New Pannello().CreateNewPanelPartL(host.Page.Shape, 600, 400, 18, False, 1L),
+                New Pannello().CreateNewPanelDoorPart(host.Page.Shape, 600, 400, 18, False, False, "Boards", "Chipboard", "White")}
+            For Each made As Element In parts
+                ' Some return the panel's container assembly.
+                Dim part As Element = If(made.Type = eZElementType.Z_ELEMENT_PART, made, made.Descendants().First(Function(e) e.Type = eZElementType.Z_ELEMENT_PART))
+                Assert.NotNull(part.Attributes.GetAttributeSet("GARDENIAPanello"))
+                Assert.Equal("600", part.Properties.GetValueByName("GARDENIA_PAN_L").ToString())
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub UpdateRefreshesThePanelPropertiesAfterASizeChange()
         Using host As New Host()
             Dim part As Element = NewPanel(host)
