@@ -153,6 +153,7 @@ namespace IronCAD
         public ShapeList Shapes(object type = null) => Shape.Shapes(type);
 
         // A profile component holds the sketch shape its paths are drawn in.
+        public bool HasProfile => m_Profile != null;
         public Element Profile => m_Profile ?? (m_Profile = new Element(eZElementType.Z_ELEMENT_PROFILE, "Profile") { Parent = Shape, Doc = Shape.Doc });
 
         // Parameters component.

@@ -1,7 +1,7 @@
 // Stand-in for the IronCAD host's scene files: a scene is kept as plain XML, one element per
 // node (Assembly, Part, Extrude, Pattern, ... or Element type="Z_ELEMENT_..."), with its custom
 // properties as Property children, and what add-ins keep on it: AttributeSet, Parameter,
-// Component (shape view variables), Extension (objects by ProgId) and Finish children.
+// Component (shape view variables, paths, profiles), Extension (objects by ProgId) and Finish children.
 using System;
 using System.Collections.Generic;
 using System.Globalization;
@@ -72,22 +72,7 @@ namespace IronCAD
             }
 
             node.Elements("Parameter").ToList().ForEach(p => element.Parameters.Add(new Parameter(element, (string)p.Attribute("name"), Value(p)) { Notes = (string)p.Attribute("notes") ?? string.Empty }));
-            foreach (IGrouping<string, XElement> components in node.Elements("Component").GroupBy(c => (string)c.Attribute("type")))
-            {
-                ComponentList list = element.Components((EyeShapeComponentTypes)Enum.Parse(typeof(EyeShapeComponentTypes), components.Key));
-                int index = 0;
-                foreach (XElement component in components)
-                {
-                    Component target = ++index <= list.Count ? list.Item(index) : list.Add();
-                    foreach (XElement variable in component.Elements("Variable"))
-                    {
-                        string[] key = ((string)variable.Attribute("key")).Split('/');
-                        Variable read = target.Variable(int.Parse(key[0]), int.Parse(key[1]));
-                        read.Value = Value(variable);
-                        read.Lock = (bool?)variable.Attribute("lock") ?? false;
-                    }
-                }
-            }
+            ReadComponents(node, element);
 
             foreach (XElement finish in node.Elements("Finish"))
             {
@@ -138,13 +123,44 @@ namespace IronCAD
             node.Add(element.Attributes.Sets.Select(set => new XElement("AttributeSet", new XAttribute("name", set.Key),
                 set.Value.Items.Select(a => Typed(new XElement("Attribute", new XAttribute("name", a.Key)), a.Value)))));
             node.Add(element.Parameters.Select(p => Typed(new XElement("Parameter", new XAttribute("name", p.Name), new XAttribute("notes", p.Notes)), p.Value)));
-            node.Add(element.AllComponents.Select(c => new XElement("Component", new XAttribute("type", c.Type),
-                c.VariableEntries.Where(v => v.Value.Value != null).Select(v => Typed(new XElement("Variable", new XAttribute("key", v.Key), new XAttribute("lock", v.Value.Lock)), v.Value.Value)))));
+            node.Add(element.AllComponents.Select(WriteComponent));
             node.Add(new[] { new KeyValuePair<int, SurfaceFinish>(0, element.Finish) }.Concat(element.PartBody.Finishes).Where(f => f.Key > 0 || f.Value.Texture != null || f.Value.Color != new SurfaceFinish().Color).Select(f => new XElement("Finish",
                 f.Key > 0 ? new XAttribute("face", f.Key) : null, new XAttribute("color", f.Value.Color), f.Value.Texture != null ? new XAttribute("texture", ((Image)f.Value.Texture).File) : null)));
             node.Add(element.Extensions.Keys.Select(progId => new XElement("Extension", new XAttribute("progId", progId))));
             node.Add(element.Children.Select(Write));
             return node;
+        }
+
+        /// <summary>A component: its variables, a path's curves, a profile's sketch shape.</summary>
+        private static XElement WriteComponent(Component c) => new XElement("Component", new XAttribute("type", c.Type),
+            c.VariableEntries.Where(v => v.Value.Value != null).Select(v => Typed(new XElement("Variable", new XAttribute("key", v.Key), new XAttribute("lock", v.Value.Lock)), v.Value.Value)),
+            c.CurveList.Count > 0 ? new XAttribute("start", Text(c.Start)) : null,
+            c.CurveList.Select(k => new XElement("Curve", new XAttribute("type", k.Type), new XAttribute("end", Text(k.End)), new XAttribute("bulge", k.Bulge))),
+            c.HasProfile ? new XElement("Profile", c.Profile.AllComponents.Select(WriteComponent)) : null);
+
+        private static void ReadComponents(XElement node, Element element)
+        {
+            foreach (IGrouping<string, XElement> components in node.Elements("Component").GroupBy(c => (string)c.Attribute("type")))
+            {
+                ComponentList list = element.Components((EyeShapeComponentTypes)Enum.Parse(typeof(EyeShapeComponentTypes), components.Key));
+                int index = 0;
+                foreach (XElement component in components)
+                {
+                    Component target = ++index <= list.Count ? list.Item(index) : list.Add();
+                    target.Start = component.Attribute("start") != null ? Numbers((string)component.Attribute("start")) : target.Start;
+                    target.CurveList.AddRange(component.Elements("Curve").Select(k => new Curve
+                        { Type = (EyeCurveTypes)Enum.Parse(typeof(EyeCurveTypes), (string)k.Attribute("type")), End = Numbers((string)k.Attribute("end")), Bulge = (double)k.Attribute("bulge") }));
+                    foreach (XElement variable in component.Elements("Variable"))
+                    {
+                        string[] key = ((string)variable.Attribute("key")).Split('/');
+                        Variable read = target.Variable(int.Parse(key[0]), int.Parse(key[1]));
+                        read.Value = Value(variable);
+                        read.Lock = (bool?)variable.Attribute("lock") ?? false;
+                    }
+
+                    component.Elements("Profile").ToList().ForEach(profile => ReadComponents(profile, target.Profile));
+                }
+            }
         }
 
         private static readonly string[] s_Data = { "Property", "AttributeSet", "Parameter", "Component", "Extension", "Finish" };
