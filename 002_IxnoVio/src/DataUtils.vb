@@ -3059,7 +3059,7 @@ Module DataUtils
                     rData("ID") = lID
                     rData("CoverID") = i
                     rData("Material") = cPanel.Cover(i).Materiale
-                    rData("MaterialType") = cPanel.Cover(i).Materiale
+                    rData("MaterialType") = cPanel.Cover(i).MaterialType
                     rData("MaterialCategory") = cPanel.Cover(i).MaterialCategory
                     rData("S") = cPanel.Cover(i).Thickness
                     rData("IsInAddiction") = cPanel.Cover(i).IsInAddiction
@@ -3090,7 +3090,7 @@ Module DataUtils
                     ' UpdateConfiguration writes i + 1 directly.
                     rData("BorderID") = cPanel.Borders(i).BorderID
                     rData("Material") = cPanel.Borders(i).Materiale
-                    rData("MaterialType") = cPanel.Borders(i).Materiale
+                    rData("MaterialType") = cPanel.Borders(i).MaterialType
                     rData("MaterialCategory") = cPanel.Borders(i).MaterialCategory
                     rData("S") = cPanel.Borders(i).Thickness
                     rData("IsInAddiction") = cPanel.Borders(i).IsInAddiction
@@ -3415,7 +3415,7 @@ Module DataUtils
                                 rData("ID") = lID
                                 rData("CoverID") = i
                                 rData("Material") = cPanel.Cover(i).Materiale
-                                rData("MaterialType") = cPanel.Cover(i).Materiale
+                                rData("MaterialType") = cPanel.Cover(i).MaterialType
                                 rData("MaterialCategory") = cPanel.Cover(i).MaterialCategory
                                 rData("S") = cPanel.Cover(i).Thickness
                                 rData("IsInAddiction") = cPanel.Cover(i).IsInAddiction
@@ -3470,7 +3470,7 @@ Module DataUtils
                                 ' ApplyConfiguration turns back into a slot with BorderID - 1.
                                 rData("BorderID") = i + 1
                                 rData("Material") = cPanel.Borders(i).Materiale
-                                rData("MaterialType") = cPanel.Borders(i).Materiale
+                                rData("MaterialType") = cPanel.Borders(i).MaterialType
                                 rData("MaterialCategory") = cPanel.Borders(i).MaterialCategory
                                 rData("S") = cPanel.Borders(i).Thickness
                                 rData("IsInAddiction") = cPanel.Borders(i).IsInAddiction

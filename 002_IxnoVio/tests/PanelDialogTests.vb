@@ -137,6 +137,31 @@ Public Class PanelDialogTests
     End Sub
 
     <Fact>
+    Public Sub AConfigurationKeepsTheTypeOfItsBorders()
+        WithDataCopy(Sub(strDir)
+                         Using host As New Host()
+                             Dim part As Element = NewPanel(host)
+                             Dim strKey As String = ""
+                             Edit(host, part, Sub(d)
+                                                  d.TreePanel.Nodes(0).Nodes("B0").Selected = True
+                                                  d.OptBorderOn.Checked = True
+                                                  d.ComboMaterialBorder.SelectedIndex = d.ComboMaterialBorder.FindStringExact("ABS")
+                                                  d.ComboMatTypesBorder.SelectedIndex = d.ComboMatTypesBorder.FindStringExact("White")
+                                                  d.btnOk.PerformClick()
+                                              End Sub)
+                             Edit(host, part, Sub(d)
+                                                  d.tsBtnNewConfig.PerformClick()
+                                                  strKey = d.TreeConfig.Nodes(0).Nodes("MAT_Chipboard").Nodes.Last().Key
+                                                  d.Close()
+                                              End Sub)
+                             Dim other As Element = NewPanel(host)
+                             Assert.True(New Pannello(other).ApplyConfiguration(Val(strKey.Substring(2))))
+                             Assert.Contains("White", {1, 2, 3, 4}.Select(Function(i) other.Properties.GetValueByName("Border" & i).ToString()))
+                         End Using
+                     End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ApplySettingsDecideWhatAConfigurationChanges()
         WithDataCopy(Sub(strDir)
                          Using host As New Host()
