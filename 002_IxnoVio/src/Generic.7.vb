@@ -279,7 +279,7 @@ Partial Public Class Generic
                 vnorms.SetPosition(vecNorm.X, vecNorm.Y, vecNorm.Z)
                 vminmax = cIZBodyFace.GetFaceBoundingBox(vBodyfaces(i))
                 aval = Utils.GetPointDistance(vminmax(0), vminmax(1), vminmax(2), vminmax(3), vminmax(4), vminmax(5))
-                If aval > aVal1 And Not vnorms.GetColinearStatus(vnormfirstCover) = ICVector4d.ICColinearStatus.ICCStatusOpposed Then
+                If aval > aVal1 And vnorms.GetColinearStatus(vnormfirstCover) = ICVector4d.ICColinearStatus.ICCStatusOpposed Then
                     m_cCovers(1).BodyFaceID = vBodyfaces(i)
                     m_cCovers(1).FaceNormal = vnorms
                     aVal1 = aval
