@@ -2,8 +2,9 @@ Imports interop.ICApiIronCAD
 Imports IronCADCOMInterop
 
 ' Members the Pannello callers use that were not in its files: SetFeaturesSuppressedState and
-' AddEDOToElm as in Generic.7, TransformLocalPosToGlobal as in cCurved.vb, and the readers of
-' what SetPanelData (Pannello.10) and SetPanelAttributes (Pannello.11) write.
+' AddEDOToElm as in Generic.7, and the readers of what SetPanelData (Pannello.10) and
+' SetPanelAttributes (Pannello.11) write. The panel drop places its part with Curved's
+' TransformLocalPosToGlobal.
 Partial Public Class Pannello
 
     Public Sub SetFeaturesSuppressedState(ByVal bState As Boolean)
@@ -124,39 +125,5 @@ Partial Public Class Pannello
         Catch ex As Exception
         End Try
     End Sub
-
-    Private Function TransformLocalPosToGlobal(ByVal objShape As Object, ByRef dx As Double, ByRef dy As Double, ByRef dz As Double, ByRef drx As Double, ByRef dry As Double, ByRef drz As Double, ByRef drangle As Double) As ICAOCommon.ICMatrix4d
-        Dim sceneUtils As New ICAOCommon.SceneUtils
-        Dim axis As ICAOCommon.ICVector4d
-        Dim matTotal, matParent As ICAOCommon.ICMatrix4d
-        Dim shape As ICAOCommon.ICShape
-
-        axis = New ICAOCommon.ICVector4d
-        matTotal = New ICAOCommon.ICMatrix4d
-
-        axis.X = drx
-        axis.Y = dry
-        axis.Z = drz
-        matTotal.SetRotationAboutArbitraryAxis(axis, drangle, True)
-        matTotal.SetTranslation(dx, dy, dz, False)
-
-        shape = New ICAOCommon.ICShape
-        shape.Shape = objShape
-
-        Dim pParent As Object = objShape
-        Do
-            If pParent.SystemID <> 0 Then
-                pParent = sceneUtils.GetShapeParent(pParent)
-                shape.Shape = pParent
-            End If
-            matParent = shape.SizeboxToParentTransform
-            matTotal.MultiplySelfByMatrix(matParent)
-        Loop While (pParent.SystemID <> 0)
-
-        matTotal.GetTranslation(dx, dy, dz)
-        matTotal.GetAxisAndAngle(drx, dry, drz, drangle)
-
-        Return matTotal
-    End Function
 
 End Class

@@ -148,7 +148,7 @@ Partial Public Class Pannello
         ' the result stays in the hit part's parent frame.
         If m_objShapeParent Is m_objShapeParent.Page.shape Then
 
-            TransformLocalPosToGlobal(objHitShape.part(False), dX, dY, dz, dRX, dRY, dRz, dAngleRad)
+            Curved.TransformLocalPosToGlobal(objHitShape.part(False), dX, dY, dz, dRX, dRY, dRz, dAngleRad)
 
         End If
 
@@ -257,7 +257,7 @@ Partial Public Class Pannello
 
         If m_objShapeParent Is m_objShapeParent.Page.shape Then
 
-            TransformLocalPosToGlobal(objHitShape.part(False), dX, dY, dz, dRX, dRY, dRz, dAngleRad)
+            Curved.TransformLocalPosToGlobal(objHitShape.part(False), dX, dY, dz, dRX, dRY, dRz, dAngleRad)
 
         End If
 

@@ -1664,7 +1664,7 @@ Imports System.Runtime.InteropServices.ComTypes
         dAngle = dAng
     End Sub
 
-    Private Function TransformLocalPosToGlobal(ByVal objShape As Object, ByRef dx As Double, ByRef dy As Double, ByRef dz As Double, ByRef drx As Double, ByRef dry As Double, ByRef drz As Double, ByRef drangle As Double) As ICAOCommon.ICMatrix4d
+    Friend Shared Function TransformLocalPosToGlobal(ByVal objShape As Object, ByRef dx As Double, ByRef dy As Double, ByRef dz As Double, ByRef drx As Double, ByRef dry As Double, ByRef drz As Double, ByRef drangle As Double) As ICAOCommon.ICMatrix4d
         Dim sceneUtils As New ICAOCommon.SceneUtils
         Dim axis As ICAOCommon.ICVector4d
         Dim matTotal, matParent As ICAOCommon.ICMatrix4d
