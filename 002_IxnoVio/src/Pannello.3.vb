@@ -72,7 +72,11 @@ Partial Public Class Pannello
             ' panel is created unless a check had already passed.
             System.Windows.Forms.MessageBox.Show(ex.Message)
         End Try
-        If bLicensed = True Then
+        If bLicensed = True Then CreatePanelOnHit(pDragDropHook)
+    End Sub
+
+    ' After the licence check: the panel at the drop point (on a face or edge: aligned to it) and its dialog
+    Friend Sub CreatePanelOnHit(ByVal pDragDropHook As Object)
             Dim objIronCADApp As Object = pDragDropHook.application
 
             Dim objIronCADBase As IZBaseApp = Nothing
@@ -162,7 +166,6 @@ Partial Public Class Pannello
             ' When creating, the dialog is modeless, so this method returns at once; editing
             ' uses a modal dialog instead.
             dlgPanel.Show(AppWinWrapper)
-        End If
     End Sub
 
     Public Sub ResetConfiguration()

@@ -67,6 +67,19 @@ Public Class PanelTests
     End Sub
 
     <Fact>
+    Public Sub APanelDroppedOnAFaceStandsOnItAndOpensItsDialog()
+        Using host As New Host()
+            Dim part As Element = host.App.Scene.Root.Add(New Element(eZElementType.Z_ELEMENT_PART, "Door") With {.Position = {0, -0.02, 0}})
+            part.Add(New Element(eZElementType.Z_ELEMENT_FEATURE_EXTRUDE, "Body") With {.Size = {0.716, 0.596, 0.019}})
+            Call New Pannello().CreatePanelOnHit(New DropHook(host.App, part, 1))
+            Dim panel As Element = host.App.Scene.Root.Descendants().First(Function(e) e.Attributes.GetAttributeSet("GARDENIAPanello") IsNot Nothing)
+            ' From the middle of face 1 (-X) out along its normal.
+            Assert.Equal({-0.6, 0.278, 0.0095, 0, 0.678, 0.0275}, CType(panel.PartBody.GetBoundingBox(), Double()).Select(Function(v) Math.Round(v, 6)))
+            Assert.Single(Application.OpenForms.OfType(Of dlgPanel)).Close()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub DroppingThePanelItemAsksForTheLicence()
         Using host As New Host()
             Call New Pannello().OnDragDropCreatePanel(New DropHook(host.App, 0, 0, 0))

@@ -43,24 +43,22 @@ namespace IronCAD
             m_Point = new[] { x, y, z };
         }
 
-        /// <summary>A drop on a face (1..6) or edge (201..) of a part: the point is the face's or edge's middle.</summary>
+        /// <summary>A drop on a face (1..6) or edge (201..) of a part: the point is the face's or edge's middle.
+        /// The hit carries the point and the normal (of the first face that holds an edge) in the part's own space.</summary>
         public DropHook(App app, Element part, int persId) : this(app, 0, 0, 0)
         {
-            ZMathPoint point;
-            if (persId < 200)
-            {
-                part.PartBody.GetFaceMidInfo(persId, out point, out ZMathVector normal);
-                m_Normal = new[] { normal.X, normal.Y, normal.Z };
-                HitElementType = EyeHitElementTypes.triElementHitTypeFace;
-            }
-            else
+            int face = persId < 200 ? persId : Enumerable.Range(1, 6).First(f => ((int[])part.PartBody.GetFaceEdgeIds(f)).Contains(persId));
+            part.PartBody.GetFaceMidInfo(face, out ZMathPoint point, out ZMathVector normal);
+            HitElementType = EyeHitElementTypes.triElementHitTypeFace;
+            if (persId > 200)
             {
                 part.PartBody.GetEdgeMidInfo(persId, out point, out ZMathVector _);
                 HitElementType = EyeHitElementTypes.triElementHitTypeEdge;
             }
 
             m_Point = new[] { point.X * 1000, point.Y * 1000, point.Z * 1000 };
-            HitElement = new HitElement(part, persId, m_Point);
+            m_Normal = part.ToLocal(new[] { normal.X, normal.Y, normal.Z }, 0);
+            HitElement = new HitElement(part, persId, part.ToLocal(new[] { point.X, point.Y, point.Z }, 1).Select(v => v * 1000).ToArray());
             ShapePath = new Collection<Element>(new List<Element> { part });
         }
 

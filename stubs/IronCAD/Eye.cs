@@ -282,6 +282,9 @@ namespace IronCAD
         public Element InstanceShape => this;
         public Element IZElement => this;
         public int TSID => Id;
+
+        /// <summary>The scene's root shape is 0; every other shape has its own id.</summary>
+        public int SystemID => Parent == null ? 0 : Id;
         public object Page => Doc?.App?.ActivePage;
 
         /// <summary>Evaluates every expression of the shape and its children, as the host's regeneration does.</summary>
@@ -356,6 +359,15 @@ namespace IronCAD
             }
 
             return p;
+        }
+
+        /// <summary>A world point (w 1) or direction (w 0) in this element's own space.</summary>
+        public double[] ToLocal(double[] point, double w)
+        {
+            double[] p = Parent == null ? (double[])point.Clone() : Parent.ToLocal(point, w);
+            double[] m = Rotation().M;
+            for (int i = 0; i < 3; i++) p[i] -= w * Position[i];
+            return Enumerable.Range(0, 3).Select(i => m[i] * p[0] + m[4 + i] * p[1] + m[8 + i] * p[2]).ToArray();
         }
     }
 
@@ -494,6 +506,9 @@ namespace IronCAD
         public Page ActivePage => new Page(this);
         public App ZIronCADApp => this;
         public App Application => this;
+
+        /// <summary>The host's setting that shows assemblies; the stand-in keeps it only.</summary>
+        public bool ShowCXAssemblies { get; set; }
 
         public ZMathPoint CreateMathPoint(object vXYZ)
         {
