@@ -281,6 +281,8 @@ Partial Public Class Generic
         Catch ex As Exception
         End Try
 
+        AddEDOToElm()
+
         Return True
     End Function
 

@@ -181,7 +181,6 @@ Partial Public Class dlgPanel
             If categoryOf(ComboMatCategory) <> .MaterialCategory Or ComboMaterial.Text <> .Materiale Or ComboMatTypes.Text <> .MaterialType Then
                 .GetMaterialInformations(categoryOf(ComboMatCategory), ComboMatTypes.Text, ComboMaterial.Text)
             End If
-            .UnitPrice = Val(txtPricePanel.Text)
             .UnitOfMeasure = ComboUnitPanel.SelectedIndex
             .Discard = Val(txtDiscardPanel.Text)
             .OverdimOptionH = ComboMaggH.SelectedIndex
@@ -206,6 +205,8 @@ Partial Public Class dlgPanel
             If CDbl(ComboH.Text) <> .H Then .H = CDbl(ComboH.Text)
             If CDbl(ComboL.Text) <> .L Then .L = CDbl(ComboL.Text)
             If CDbl(ComboS.Text) <> .S Then .S = CDbl(ComboS.Text)
+            'after the thickness, which prices the panel from its table
+            .UnitPrice = Val(txtPricePanel.Text)
             .FixedH = TogglePanelH.Checked
             .FixedL = TogglePanelL.Checked
             .FixedS = TogglePanelS.Checked
@@ -227,7 +228,7 @@ Partial Public Class dlgPanel
                 .ArcDirection = ComboDirArc.SelectedIndex
             End If
             If toggleApplyTexture.Checked <> .ApplyTexture Then .ApplyTexture = toggleApplyTexture.Checked
-            .StoreInformations()
+            .setBOMInformations()
             .UpdatePanelInformations()
         End With
         SaveSetting("JalsarioEng-Panel", "Panel", "H", ComboH.Text)
@@ -472,6 +473,12 @@ Partial Public Class dlgPanel
         txtMatTypesCover.Visible = ComboMatTypesCover.SelectedIndex < 0
         txtMaterialBorder.Visible = ComboMaterialBorder.SelectedIndex < 0
         txtMatTypesBorder.Visible = ComboMatTypesBorder.SelectedIndex < 0
+    End Sub
+
+    'the checked treatments go to the cover or border selected in the tree
+    Private Sub btnApplyTreatment_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnApplyTreatment.Click
+        If selectedIndex("C") >= 0 Then m_cPanel(selectedIndex("C")).Treatments = CheckListTreatmentCover.CheckedItems.Cast(Of String).ToArray()
+        If selectedIndex("B") >= 0 Then m_cPanel.Borders(selectedIndex("B")).Treatments = CheckListTreatmentBorder.CheckedItems.Cast(Of String).ToArray()
     End Sub
 
     Private Sub ToggleCoverRef_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToggleCoverRef.CheckedChanged

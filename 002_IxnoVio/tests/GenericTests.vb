@@ -36,6 +36,7 @@ Public Class GenericTests
             Assert.Equal("Chipboard", part.Material)
             Assert.Equal("{77311BFB-70FD-4de1-B007-D6FE770F5D6F}", part.Components(IronCADCOMInterop.EyeShapeComponentTypes.triAddOn).Item(1).Variable(IronCADCOMInterop.EyeAddOnComponentVariables.triClassID).Value)
             Assert.Equal("Front", part.Properties.GetValueByName("CATEGORY"))
+            Assert.Contains("IxnoVio.PannelloEDO", part.Extensions.Keys)
             ' The two covers lie on the panel's two opposite faces.
             Assert.Equal({"5", "6"}, {0, 1}.Select(Function(i) part.Attributes.Sets("Cover_" & i)("IDFaceIndex").AttributeValue.ToString()))
             Assert.Single(host.Texts)

@@ -8,11 +8,11 @@ Public Class PanelDialogTests
     End Function
 
     'the panel dialog opened on the part, answered by a; True when it ended with OK
-    Private Shared Function Edit(host As Host, part As Element, a As Action(Of dlgPanel)) As Boolean
+    Private Shared Function Edit(host As Host, part As Element, a As Action(Of dlgPanel), Optional panel As Pannello = Nothing) As Boolean
         host.Answer = Sub(f)
                           If TypeOf f Is dlgPanel Then a(CType(f, dlgPanel)) Else f.Close()
                       End Sub
-        Return New Pannello().EditPanel(part)
+        Return If(panel, New Pannello()).EditPanel(part)
     End Function
 
     'the sample data copied to a temp folder that PanelDir points at while a runs
@@ -40,12 +40,15 @@ Public Class PanelDialogTests
                                              shown = d.ComboH.Text & "|" & d.ComboMaterial.Text & "|" & d.ComboMatTypes.Text & "|" & d.txtPartNumber.Text & "|" & d.txtPricePanel.Text
                                              d.ComboL.Text = "500"
                                              d.ComboMatTypes.SelectedIndex = d.ComboMatTypes.FindStringExact("Black")
+                                             d.ComboS.Text = "25"
+                                             d.txtPricePanel.Text = "80.5"
                                              d.btnOk.PerformClick()
                                          End Sub))
             Assert.Equal("400|Chipboard|White|PB18-White|10.2", shown)
-            Assert.Equal({0.018, 0.4, 0.5}, part.BodySize.Select(Function(v) Math.Round(v, 6)))
-            Assert.Equal("PB18-Black", part.BOMPartNumber)
-            Assert.Equal("Chipboard Black 400x500x18", part.BOMDescription)
+            Assert.Equal({0.025, 0.4, 0.5}, part.BodySize.Select(Function(v) Math.Round(v, 6)))
+            Assert.Equal(80.5, part.Attributes.Sets("GARDENIAPanello")("UnitPrice").AttributeValue)
+            Assert.Equal("PB25-Black", part.BOMPartNumber)
+            Assert.Equal("Chipboard Black 400x500x25", part.BOMDescription)
             Assert.Equal("Black", part.Material)
             Assert.Equal("Black", part.Attributes.Sets("GARDENIAPanello")("MaterialType").AttributeValue)
             Assert.Equal("500", part.Properties.GetValueByName("GARDENIA_PAN_L").ToString())
@@ -72,15 +75,22 @@ Public Class PanelDialogTests
     Public Sub ABorderSetForAllEdgesIsWrittenOnOk()
         Using host As New Host()
             Dim part As Element = NewPanel(host)
+            Dim panel As New Pannello()
+            Dim applied As String = ""
             Edit(host, part, Sub(d)
                                  d.TreePanel.Nodes(0).Nodes("B0").Selected = True
                                  d.OptBorderOn.Checked = True
                                  d.ComboMaterialBorder.SelectedIndex = d.ComboMaterialBorder.FindStringExact("ABS")
                                  d.ComboMatTypesBorder.SelectedIndex = d.ComboMatTypesBorder.FindStringExact("White")
                                  d.ToggleApplyToAllBorders.Checked = True
+                                 d.CheckListTreatmentBorder.SetItemChecked(1, True)
+                                 d.btnApplyTreatment.PerformClick()
+                                 applied = String.Join(",", panel.Borders(0).Treatments)
                                  d.btnOk.PerformClick()
-                             End Sub)
+                             End Sub, panel)
             Assert.Equal({"White", "White", "White", "White"}, {1, 2, 3, 4}.Select(Function(i) part.Properties.GetValueByName("Border" & i).ToString()))
+            Assert.Equal("Lacquering", applied)
+            Assert.Contains("Lacquering", part.Attributes.Sets("Border_1")("Treatments").AttributeValue.ToString())
         End Using
     End Sub
 
@@ -120,7 +130,7 @@ Public Class PanelDialogTests
                              Assert.Equal("Chipboard Black 400x600x25", node.Text)
                              Dim strXml As String = IO.File.ReadAllText(strDir & "/Configurations/Configurations.xml")
                              Assert.Contains("<Name>Chipboard Black 400x600x25</Name>", strXml)
-                             Assert.Contains("<UnitPrice>12.8</UnitPrice>", strXml)
+                             Assert.Contains("<UnitPrice>10.2</UnitPrice>", strXml)
                              Dim other As Element = NewPanel(host)
                              Assert.True(New Pannello(other).ApplyConfiguration(Val(node.Key.Substring(2))))
                              Assert.Equal("Black", other.Material)

@@ -75,7 +75,9 @@ Public Class PanelTests
             Dim panel As Element = host.App.Scene.Root.Descendants().First(Function(e) e.Attributes.GetAttributeSet("GARDENIAPanello") IsNot Nothing)
             ' From the middle of face 1 (-X) out along its normal.
             Assert.Equal({-0.6, 0.278, 0.0095, 0, 0.678, 0.0275}, CType(panel.PartBody.GetBoundingBox(), Double()).Select(Function(v) Math.Round(v, 6)))
-            Assert.Single(Application.OpenForms.OfType(Of dlgPanel)).Close()
+            ' OK writes the panel with its information overlay.
+            Assert.Single(Application.OpenForms.OfType(Of dlgPanel)).btnOk.PerformClick()
+            Assert.Contains("IxnoVio.PannelloEDO", panel.Extensions.Keys)
         End Using
     End Sub
 

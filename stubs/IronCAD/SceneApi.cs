@@ -129,7 +129,8 @@ namespace IronCAD
 
     public partial class CustomProperties
     {
-        public void RemoveAt(int lIndex) => Items.RemoveAt(lIndex);
+        /// <summary>By position from 1, as the host counts here (GetAt counts from 0).</summary>
+        public void RemoveAt(int lIndex) => Items.RemoveAt(lIndex - 1);
     }
 
     /// <summary>
