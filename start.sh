@@ -4,6 +4,8 @@
 set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# vbnc, the Visual Basic compiler VBCodeProvider runs: stubs/vbnc.
+export PATH="$PWD/stubs/vbnc:$PATH"
 dotnet build Solution.sln -nologo -v q
 002_IxnoVio/data/setup-registry.sh
 mkdir -p /usr/share/CalroniaAddIn/IcSolvatia /tmp/SolvaTiaExport

@@ -3,6 +3,8 @@
 set -e
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
+# vbnc, the Visual Basic compiler VBCodeProvider runs: stubs/vbnc.
+export PATH="$PWD/stubs/vbnc:$PATH"
 dotnet build Solution.sln -nologo -v q
 002_IxnoVio/data/setup-registry.sh
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)

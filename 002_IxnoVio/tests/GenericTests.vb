@@ -48,11 +48,12 @@ Public Class GenericTests
             Dim part As Element = NewPart(host, "Door")
             Create(host, part)
             Dim shown As String = ""
+            Dim g As New Generic()
             host.Answer = Sub(f)
                               Dim d As dlgGeneric = f
                               shown = d.ComboMaterial.Text & "|" & d.ComboMatTypes.Text & "|" & d.txtL.Text & "|" & d.TreePanel.Nodes(0).Nodes.Count
                               d.ComboMaggH.SelectedIndex = 1
-                              d.txtMaggH.Text = "5"
+                              d.txtMaggH.Text = "S + 2"
                               d.OptGrainDirL.Checked = True
                               d.ComboUnitPanel.SelectedIndex = 1
                               d.TreePanel.Nodes(0).Nodes(0).Selected = True
@@ -61,11 +62,15 @@ Public Class GenericTests
                               d.txtMaggLBorder.Text = "2"
                               d.btnOk.PerformClick()
                           End Sub
-            Call New Generic().EditPanel(part)
+            g.EditPanel(part)
             Assert.Equal("Chipboard|Grey|716|6", shown)
             Dim attrs = part.Attributes.Sets("GARDENIAPanelloGeneric")
             Assert.Equal(1, attrs("OverDimOptionH").AttributeValue)
-            Assert.Equal("5", attrs("OverDimValueH").AttributeValue)
+            Assert.Equal("S + 2", attrs("OverDimValueH").AttributeValue)
+            ' The cut height adds the formula's percentage: 596 + 596 * (19 + 2) / 100.
+            Dim dH, dL, dS As Double
+            g.getMisuraSezionataOfPanel(dH, dL, dS)
+            Assert.Equal(721.16, dH, 6)
             Assert.Equal(2, attrs("GrainDirection").AttributeValue)
             Assert.Equal(1, attrs("UnitOfMeasure").AttributeValue)
             Assert.Equal(True, part.Attributes.Sets("Cover_0")("IsActive").AttributeValue)
