@@ -196,7 +196,8 @@ Partial Public Class dlgPanel
                 tCustoms(i).strTitle = GridCustom.Rows(i).Cells(0).Value & ""
                 tCustoms(i).strValue = GridCustom.Rows(i).Cells(1).Value & ""
             Next
-            .CustomData = tCustoms
+            'the part's other properties stay: setBOMInformations writes them all anew
+            .CustomData = If(.CustomData, {}).Where(Function(c) Not tCustoms.Any(Function(t) t.strTitle = c.strTitle)).Concat(tCustoms).ToArray()
             .CodeAuto = ToggleAutoCode.Checked
             .DescrAuto = ToggleAutoDescr.Checked
             If Not .CodeAuto Then .PartNumber = txtPartNumber.Text

@@ -35,6 +35,7 @@ Public Class PanelDialogTests
     Public Sub EditingSizeAndMaterialChangesThePart()
         Using host As New Host()
             Dim part As Element = NewPanel(host)
+            part.Properties.AddCustomProp("CalroniaProcessId1", "12", True)
             Dim shown As String = ""
             Assert.True(Edit(host, part, Sub(d)
                                              shown = d.ComboH.Text & "|" & d.ComboMaterial.Text & "|" & d.ComboMatTypes.Text & "|" & d.txtPartNumber.Text & "|" & d.txtPricePanel.Text
@@ -52,6 +53,7 @@ Public Class PanelDialogTests
             Assert.Equal("Black", part.Material)
             Assert.Equal("Black", part.Attributes.Sets("GARDENIAPanello")("MaterialType").AttributeValue)
             Assert.Equal("500", part.Properties.GetValueByName("GARDENIA_PAN_L").ToString())
+            Assert.Equal("12", part.Properties.GetValueByName("CalroniaProcessId1"))
         End Using
     End Sub
 
