@@ -6,8 +6,10 @@ export MONO_IOMAP=all
 # vbnc, the Visual Basic compiler VBCodeProvider runs: stubs/vbnc.
 export PATH="$PWD/stubs/vbnc:$PATH"
 dotnet build Solution.sln -nologo -v q
-002_IxnoVio/data/setup-registry.sh
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+# The tests keep their registry (settings, dialog places) apart from the user's.
+export NUGET_PACKAGES=${NUGET_PACKAGES:-$HOME/.nuget/packages} HOME=$(mktemp -d)
+002_IxnoVio/data/setup-registry.sh
 tests=$(ls bin/*.Tests.dll)
 run() { if [ -n "$DISPLAY" ]; then "$@"; else xvfb-run -a "$@"; fi; }
 status=0
