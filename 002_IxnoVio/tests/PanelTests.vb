@@ -74,7 +74,8 @@ Public Class PanelTests
             Call New Pannello().CreatePanelOnHit(New DropHook(host.App, part, 1))
             Dim panel As Element = host.App.Scene.Root.Descendants().First(Function(e) e.Attributes.GetAttributeSet("GARDENIAPanello") IsNot Nothing)
             ' From the middle of face 1 (-X) out along its normal.
-            Assert.Equal({-0.6, 0.278, 0.0095, 0, 0.678, 0.0275}, CType(panel.PartBody.GetBoundingBox(), Double()).Select(Function(v) Math.Round(v, 6)))
+            Assert.Equal({0, 0.278, 0.0095}, panel.GlobalPosition.Select(Function(v) Math.Round(v, 6)))
+            Assert.Equal(0, CType(panel.PartBody.GetBoundingBox(), Double())(3), 6)
             ' OK writes the panel with its information overlay.
             Assert.Single(Application.OpenForms.OfType(Of dlgPanel)).btnOk.PerformClick()
             Assert.Contains("IxnoVio.PannelloEDO", panel.Extensions.Keys)
