@@ -79,6 +79,10 @@ Public Class PanelTests
             ' OK writes the panel with its information overlay.
             Assert.Single(Application.OpenForms.OfType(Of dlgPanel)).btnOk.PerformClick()
             Assert.Contains("IxnoVio.PannelloEDO", panel.Extensions.Keys)
+            ' With no material chosen, the scene is still saved, and the panel reads back its size.
+            Dim path As String = IO.Path.GetTempFileName()
+            SceneFile.Save(host.App.Scene, path)
+            Assert.Equal(panel.BodySize, SceneFile.Load(path).Root.Descendants().First(Function(e) e.Attributes.GetAttributeSet("GARDENIAPanello") IsNot Nothing).BodySize)
         End Using
     End Sub
 

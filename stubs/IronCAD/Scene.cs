@@ -119,10 +119,11 @@ namespace IronCAD
 
         public eZElementType Type { get; set; }
         public int Id { get; }
-        public string Name { get; set; }
+        // The host keeps a Nothing string an add-in writes as an empty one.
+        public string Name { get; set => field = value ?? string.Empty; }
         public IZDoc OwningDoc => Doc;
-        public string BOMPartNumber { get; set; } = string.Empty;
-        public string BOMDescription { get; set; } = string.Empty;
+        public string BOMPartNumber { get; set => field = value ?? string.Empty; } = string.Empty;
+        public string BOMDescription { get; set => field = value ?? string.Empty; } = string.Empty;
         public eZOperationType OperationType { get; set; } = eZOperationType.Z_UNITE;
         public double Length { get => Size[0]; set => Size[0] = value; }
         public double Width { get => Size[1]; set => Size[1] = value; }

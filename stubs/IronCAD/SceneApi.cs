@@ -300,7 +300,7 @@ namespace IronCAD
 
         public string Name { get; set; }
         public object Value { get; set; }
-        public string Notes { get; set; } = string.Empty;
+        public string Notes { get; set => field = value ?? string.Empty; } = string.Empty;
 
         object IZParameter.Value
         {
@@ -368,7 +368,7 @@ namespace IronCAD
         public ZCustomPropMgr GetCustomPropMgr(bool vbShared) => Properties;
         public ZBody GetBody() => PartBody;
 
-        public void SetMaterialName(string bstrName, bool vbUpdateDensity) => Material = bstrName;
+        public void SetMaterialName(string bstrName, bool vbUpdateDensity) => Material = bstrName ?? string.Empty;
 
         public object AddExtensionObject(string bstrProgId, bool vbShared)
         {
