@@ -298,7 +298,7 @@ namespace IronCAD
             Value = value;
         }
 
-        public string Name { get; set; }
+        public string Name { get; set => field = value ?? string.Empty; }
         public object Value { get; set; }
         public string Notes { get; set => field = value ?? string.Empty; } = string.Empty;
 
