@@ -223,7 +223,7 @@ namespace IcSolvatia.Addin
             {
                 IZSceneDoc activeScene = (IZSceneDoc)IronCADApp.ActiveDoc;
                 // An empty scene skips the probe and keeps the integration marked valid.
-                if (activeScene.GetChildrenElementsCount() > 0)
+                if (activeScene != null && activeScene.GetChildrenElementsCount() > 0)
                 {
                     IZElement enumChild = activeScene.GetFirstChild();       
                     OKEQuery.OKEQuery feCheck = new OKEQuery.OKEQuery();
