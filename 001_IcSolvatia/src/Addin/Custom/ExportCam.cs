@@ -214,136 +214,141 @@ namespace IcSolvatia.Addin.Custom
 
                 //Overdimension 
                 bool isOverdimensioned = false;
-                // An oversized panel has its border info blanked for the ini and restored
-                // afterwards from the copies kept above.
-                if (panelInfo.OverDimensionLength > 0 || panelInfo.OverDimensionWidth > 0)
-                {
-                    string[] stringArrayOverdimensionCode = new string[4];
-                    double[] doubleArrayOverdimensionCode = new double[4];
-                    m_OKEQuery.setJalsarioPanelBorderInfo(izElement, string.Empty, stringArrayOverdimensionCode, stringArrayOverdimensionCode, doubleArrayOverdimensionCode, panelInfo.BorderReferenceSide);
-                    isOverdimensioned = true;
-                }
-                else
-                {
-                    string edgeCode = Utilities.CreateEdgeCode(izElement);
-                    Utilities.SetCustomParameter(izElement, "OKE_IDCODE", edgeCode);
-
-                }
-
                 int childCount = 0;
-                if (izElement.GetChildrenCount() > 0)
-                {
-                    object basicElement;
-                    IZElement child;
-                    ZArray zArry = izElement.GetChildrenZArray();
-                    zArry.Count(out childCount);
-
-                    for (int i_child = 0; i_child < childCount; i_child++)
-                    {
-                        zArry.Get(i_child, out basicElement);
-                        child = basicElement as IZElement;
-                        string name = child.Name;
-
-                        string mat = string.Empty;
-                        izElement.GetMaterialNameProperty(out mat);
-                        // BOM description and part number are set to the material and name during
-                        // creation and restored from the values read at the start.
-                        izPart.BOMDescription = mat;
-                        izPart.BOMPartNumber = izElement.Name;
-
-                        // Subtracting extrudes whose name starts with "|" are exported as drills
-                        if (child.Type == eZElementType.Z_ELEMENT_FEATURE_EXTRUDE
-                           && child.Name.StartsWith("|")
-                           && ((IZFeature)child).OperationType == eZOperationType.Z_SUBTRACT
-                            )
-                        {
-                            child.Name = "HWDrill" + child.Name;
-                        }
-
-
-                        // Remove the fixed tool sequence code from the name to avoid duplicated operations;
-                        // the original name is restored after the ini content is created
-                            if (child.Type == eZElementType.Z_ELEMENT_FEATURE_EXTRUDE
-                            && child.Name.ToLower().Contains("|"+m_IcSolvatiaConfiguration.FixToolSequensCode.ToLower() + "_")
-                            && ((IZFeature)child).OperationType == eZOperationType.Z_SUBTRACT)
-                        {
-                      
-                            // Keyed by child id so the name can be restored later; the same child
-                            // twice would throw here.
-                            fixToolSequences.Add(child.Id, child.Name);
-                            int index = child.Name.IndexOf("|");
-                            string temp = child.Name.Substring(0, index);
-                            // Drops the four characters after the first "|", so "A|FT01_x" becomes
-                            // "A|_x"; this assumes the sequence code is four characters long.
-                            temp += "|" + child.Name.Substring(index + 5, child.Name.Length - index - 5);
-                            child.Name = temp;
-                            Utilities.ProcessOKE_IDCODE(izElement, m_IcSolvatiaConfiguration.FixToolSequensCode);
-                        }
-                    }
-                }
-
-                // Line breaks in the remarks break the link between the CAM file and the stock panel,
-                // so they are removed while the ini content is created
                 string[] strings_SmartRemarks = new string[5];
-                strings_SmartRemarks[0] = Utilities.GetCustomParameter(izElement, "ictb_CuttingRemarks");
-                strings_SmartRemarks[1] = Utilities.GetCustomParameter(izElement, "ictb_EdgingRemarks");
-                strings_SmartRemarks[2] = Utilities.GetCustomParameter(izElement, "ictb_CncRemarks");
-                if (!String.IsNullOrEmpty(strings_SmartRemarks[0]))
-                    Utilities.SetCustomParameter(izElement, "ictb_CuttingRemarks", strings_SmartRemarks[0].Replace("\r\n", String.Empty));
-
-                if (!String.IsNullOrEmpty(strings_SmartRemarks[1]))
-                    Utilities.SetCustomParameter(izElement, "ictb_EdgingRemarks", strings_SmartRemarks[1].Replace("\r\n", String.Empty));
-
-                if (!String.IsNullOrEmpty(strings_SmartRemarks[2]))
-                    Utilities.SetCustomParameter(izElement, "ictb_CncRemarks", strings_SmartRemarks[2].Replace("\r\n", String.Empty));
-
-                // Remove invalid characters to avoid problems
                 string izelementName = izElement.Name;
-                izElement.Name = Utilities.ReplaceInvalidfileCharacters(izelementName);
-
-                // The name must be clean only while the content is built; the real name is
-                // restored right after.
-                CamContent = m_OKEQuery.CreateIniContent(izElement);
-
-                izElement.Name = izelementName;
-
-                izPart.BOMDescription = defDescription;
-                izPart.BOMPartNumber = defPartNumber;
-
-                if (fixToolSequences.Count > 0)
+                try
                 {
-                    // Reuses childCount from the first pass, which assumes the children did not
-                    // change while the content was built.
-                    for (int i_child = 0; i_child < childCount; i_child++)
+                    // An oversized panel has its border info blanked for the ini and restored
+                    // afterwards from the copies kept above.
+                    if (panelInfo.OverDimensionLength > 0 || panelInfo.OverDimensionWidth > 0)
                     {
-                        object temp;
-                        izElement.GetChildrenZArray().Get(i_child, out temp);
-                        IZElement child = temp as IZElement;
+                        string[] stringArrayOverdimensionCode = new string[4];
+                        double[] doubleArrayOverdimensionCode = new double[4];
+                        m_OKEQuery.setJalsarioPanelBorderInfo(izElement, string.Empty, stringArrayOverdimensionCode, stringArrayOverdimensionCode, doubleArrayOverdimensionCode, panelInfo.BorderReferenceSide);
+                        isOverdimensioned = true;
+                    }
+                    else
+                    {
+                        string edgeCode = Utilities.CreateEdgeCode(izElement);
+                        Utilities.SetCustomParameter(izElement, "OKE_IDCODE", edgeCode);
 
-                        foreach (System.Collections.Generic.KeyValuePair<int, string> keyValue in fixToolSequences)
+                    }
+
+                    if (izElement.GetChildrenCount() > 0)
+                    {
+                        object basicElement;
+                        IZElement child;
+                        ZArray zArry = izElement.GetChildrenZArray();
+                        zArry.Count(out childCount);
+
+                        for (int i_child = 0; i_child < childCount; i_child++)
                         {
-                            if (keyValue.Key == child.Id)
+                            zArry.Get(i_child, out basicElement);
+                            child = basicElement as IZElement;
+                            string name = child.Name;
+
+                            string mat = string.Empty;
+                            izElement.GetMaterialNameProperty(out mat);
+                            // BOM description and part number are set to the material and name during
+                            // creation and restored from the values read at the start.
+                            izPart.BOMDescription = mat;
+                            izPart.BOMPartNumber = izElement.Name;
+
+                            // Subtracting extrudes whose name starts with "|" are exported as drills
+                            if (child.Type == eZElementType.Z_ELEMENT_FEATURE_EXTRUDE
+                               && child.Name.StartsWith("|")
+                               && ((IZFeature)child).OperationType == eZOperationType.Z_SUBTRACT
+                                )
                             {
-                                child.Name = keyValue.Value;
-                                break;
+                                child.Name = "HWDrill" + child.Name;
+                            }
+
+
+                            // Remove the fixed tool sequence code from the name to avoid duplicated operations;
+                            // the original name is restored after the ini content is created
+                                if (child.Type == eZElementType.Z_ELEMENT_FEATURE_EXTRUDE
+                                && child.Name.ToLower().Contains("|"+m_IcSolvatiaConfiguration.FixToolSequensCode.ToLower() + "_")
+                                && ((IZFeature)child).OperationType == eZOperationType.Z_SUBTRACT)
+                            {
+                      
+                                // Keyed by child id so the name can be restored later; the same child
+                                // twice would throw here.
+                                fixToolSequences.Add(child.Id, child.Name);
+                                int index = child.Name.IndexOf("|");
+                                string temp = child.Name.Substring(0, index);
+                                // Drops the four characters after the first "|", so "A|FT01_x" becomes
+                                // "A|_x"; this assumes the sequence code is four characters long.
+                                temp += "|" + child.Name.Substring(index + 5, child.Name.Length - index - 5);
+                                child.Name = temp;
+                                Utilities.ProcessOKE_IDCODE(izElement, m_IcSolvatiaConfiguration.FixToolSequensCode);
                             }
                         }
                     }
+
+                    // Line breaks in the remarks break the link between the CAM file and the stock panel,
+                    // so they are removed while the ini content is created
+                    strings_SmartRemarks[0] = Utilities.GetCustomParameter(izElement, "ictb_CuttingRemarks");
+                    strings_SmartRemarks[1] = Utilities.GetCustomParameter(izElement, "ictb_EdgingRemarks");
+                    strings_SmartRemarks[2] = Utilities.GetCustomParameter(izElement, "ictb_CncRemarks");
+                    if (!String.IsNullOrEmpty(strings_SmartRemarks[0]))
+                        Utilities.SetCustomParameter(izElement, "ictb_CuttingRemarks", strings_SmartRemarks[0].Replace("\r\n", String.Empty));
+
+                    if (!String.IsNullOrEmpty(strings_SmartRemarks[1]))
+                        Utilities.SetCustomParameter(izElement, "ictb_EdgingRemarks", strings_SmartRemarks[1].Replace("\r\n", String.Empty));
+
+                    if (!String.IsNullOrEmpty(strings_SmartRemarks[2]))
+                        Utilities.SetCustomParameter(izElement, "ictb_CncRemarks", strings_SmartRemarks[2].Replace("\r\n", String.Empty));
+
+                    // Remove invalid characters to avoid problems
+                    izElement.Name = Utilities.ReplaceInvalidfileCharacters(izelementName);
+
+                    // The name must be clean only while the content is built; the real name is
+                    // restored right after.
+                    CamContent = m_OKEQuery.CreateIniContent(izElement);
                 }
-
-                // Only remarks that were non-empty were changed, so only those are written back.
-                if (!String.IsNullOrEmpty(strings_SmartRemarks[0]))
-                    Utilities.SetCustomParameter(izElement, "ictb_CuttingRemarks", strings_SmartRemarks[0]);
-
-                if (!String.IsNullOrEmpty(strings_SmartRemarks[1]))
-                    Utilities.SetCustomParameter(izElement, "ictb_EdgingRemarks", strings_SmartRemarks[1]);
-
-                if (!String.IsNullOrEmpty(strings_SmartRemarks[2]))
-                    Utilities.SetCustomParameter(izElement, "ictb_CncRemarks", strings_SmartRemarks[2]);
-
-                if (isOverdimensioned)
+                finally
                 {
-                    m_OKEQuery.setJalsarioPanelBorderInfo(izElement, edgeBandCategorie, edgeBandMaterialsTemp, edgeBandMaterialsTemp, edgeBandThicknessenTemp, panelInfo.BorderReferenceSide);
+                    izElement.Name = izelementName;
+
+                    izPart.BOMDescription = defDescription;
+                    izPart.BOMPartNumber = defPartNumber;
+
+                    if (fixToolSequences.Count > 0)
+                    {
+                        // Reuses childCount from the first pass, which assumes the children did not
+                        // change while the content was built.
+                        for (int i_child = 0; i_child < childCount; i_child++)
+                        {
+                            object temp;
+                            izElement.GetChildrenZArray().Get(i_child, out temp);
+                            IZElement child = temp as IZElement;
+
+                            foreach (System.Collections.Generic.KeyValuePair<int, string> keyValue in fixToolSequences)
+                            {
+                                if (keyValue.Key == child.Id)
+                                {
+                                    child.Name = keyValue.Value;
+                                    break;
+                                }
+                            }
+                        }
+                    }
+
+                    // Only remarks that were non-empty were changed, so only those are written back.
+                    if (!String.IsNullOrEmpty(strings_SmartRemarks[0]))
+                        Utilities.SetCustomParameter(izElement, "ictb_CuttingRemarks", strings_SmartRemarks[0]);
+
+                    if (!String.IsNullOrEmpty(strings_SmartRemarks[1]))
+                        Utilities.SetCustomParameter(izElement, "ictb_EdgingRemarks", strings_SmartRemarks[1]);
+
+                    if (!String.IsNullOrEmpty(strings_SmartRemarks[2]))
+                        Utilities.SetCustomParameter(izElement, "ictb_CncRemarks", strings_SmartRemarks[2]);
+
+                    if (isOverdimensioned)
+                    {
+                        m_OKEQuery.setJalsarioPanelBorderInfo(izElement, edgeBandCategorie, edgeBandMaterialsTemp, edgeBandMaterialsTemp, edgeBandThicknessenTemp, panelInfo.BorderReferenceSide);
+                    }
                 }
 
                 fixToolSequences.Clear();
