@@ -94,7 +94,7 @@ namespace IcSolvatia.Addin.Custom
         }
 
         /// <summary>
-        /// Returns a text only when the thickness array has exactly two entries and the thickness
+        /// Returns a text only when the thickness array has at least two entries and the thickness
         /// is not zero, formatted as material-code-thickness with one decimal, for example
         /// "PVC-E12-2.0".
         /// </summary>
@@ -102,7 +102,7 @@ namespace IcSolvatia.Addin.Custom
         {
             get
             {
-                if (m_EdgeBandThicknesses.Length == 2)
+                if (m_EdgeBandThicknesses.Length >= 2)
                 {
                     if (m_EdgeBandThicknesses[1] != 0)
                     {
@@ -147,14 +147,14 @@ namespace IcSolvatia.Addin.Custom
         }
 
         /// <summary>
-        /// Returns a text only when the thickness array has exactly one entry and that thickness is
+        /// Returns a text only when the thickness array has at least one entry and the first thickness is
         /// not zero.
         /// </summary>
         public string EdgeW1
         {
             get
             {
-                if (m_EdgeBandThicknesses.Length == 1)
+                if (m_EdgeBandThicknesses.Length >= 1)
                 {
                     if (m_EdgeBandThicknesses[0] != 0)
                     {
@@ -173,14 +173,14 @@ namespace IcSolvatia.Addin.Custom
         }
 
         /// <summary>
-        /// Returns a text only when the thickness array has exactly three entries and the third
+        /// Returns a text only when the thickness array has at least three entries and the third
         /// thickness is not zero.
         /// </summary>
         public string EdgeW2
         {
             get
             {
-                if (m_EdgeBandThicknesses.Length == 3)
+                if (m_EdgeBandThicknesses.Length >= 3)
                 {
                     if (m_EdgeBandThicknesses[2] != 0)
                     {
