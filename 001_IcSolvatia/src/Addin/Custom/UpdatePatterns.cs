@@ -46,9 +46,11 @@ namespace IcSolvatia.Addin.Custom
             }
             catch (Exception ex)
             {
-                // Errors are only written to the console, so the user sees nothing and the wait
-                // cursor stays on.
+                // Errors are written to the console and shown to the user, and the wait
+                // cursor is turned off.
                 System.Console.WriteLine(ex.Message);
+                System.Windows.Forms.Application.UseWaitCursor = false;
+                MessageBox.Show(ex.Message, DialogTitle, MessageBoxButtons.OK, MessageBoxIcon.Error);
             }
         }
 
