@@ -1057,8 +1057,8 @@ namespace IcSolvatia.Addin
                 Cursor.Current = Cursors.WaitCursor;
                 Application.UseWaitCursor = true;
 
-                Custom.ValriTro valriTro = new ValriTro(m_IcSolvatiaConfiguration);
-                valriTro.ApplyHWDrill(izElementList, izSceneDoc);
+                Custom.HWDrilling hwDrilling = new HWDrilling(m_IcSolvatiaConfiguration);
+                hwDrilling.ApplyHWDrill(izElementList, izSceneDoc);
 
                 Application.UseWaitCursor = false;
             }

@@ -15,12 +15,12 @@ namespace IcSolvatia.Addin.Custom
     /// Marks elements as hardware drilling by renaming and suppressing them; the dialog title is
     /// built once per instance from the assembly's file version and revision.
     /// </summary>
-    public class ValriTro
+    public class HWDrilling
     {
         private string m_DialogTilteVersion;
         private IcSolvatiaConfiguration m_IcSolvatiaConfiguration;
 
-        public ValriTro(IcSolvatiaConfiguration icSolvatiaConfiguration)
+        public HWDrilling(IcSolvatiaConfiguration icSolvatiaConfiguration)
         {
             m_IcSolvatiaConfiguration = icSolvatiaConfiguration;
 
