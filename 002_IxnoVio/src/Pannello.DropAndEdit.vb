@@ -162,7 +162,7 @@ Partial Public Class Pannello
             Dim AppWinWrapper As New Win32HWNDWrapper(CType(hwnd, IntPtr))
             dlgPanel.ICBaseApp = objIronCADBase
             dlgPanel.OnEdit = False
-            dlgPanel.GarneTo = Me
+            dlgPanel.GARDENIAPanel = Me
             ' When creating, the dialog is modeless, so this method returns at once; editing
             ' uses a modal dialog instead.
             dlgPanel.Show(AppWinWrapper)
@@ -350,7 +350,7 @@ Partial Public Class Pannello
             AppWinWrapper = New Win32HWNDWrapper(CType(hwnd, IntPtr))
             dlgPanel.ICBaseApp = m_cIZPanelElm.Application
             dlgPanel.OnEdit = True
-            dlgPanel.GarneTo = Me
+            dlgPanel.GARDENIAPanel = Me
             dlgPanel.OnEditByCabinet = False
             ' The function returns True only when the dialog ends with OK; Cancel, or failing
             ' to read the BOM information, returns False.

@@ -27,7 +27,7 @@ Partial Public Class dlgPanel
         End Set
     End Property
 
-    Public WriteOnly Property GarneTo() As Pannello
+    Public WriteOnly Property GARDENIAPanel() As Pannello
         Set(ByVal value As Pannello)
             m_cPanel = value
         End Set
