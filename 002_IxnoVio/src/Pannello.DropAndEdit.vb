@@ -184,7 +184,7 @@ Partial Public Class Pannello
                 Try
                     ' A panel without this attribute set raises an error here; it is ignored
                     ' and only the variable above is reset.
-                    cAttributeSet = cIZAttrMgr.GetAttributeSet("GarneTolo")
+                    cAttributeSet = cIZAttrMgr.GetAttributeSet("GARDENIAPanello")
                 Catch ex As Exception
                 End Try
 
