@@ -255,9 +255,13 @@ namespace IcSolvatia.Addin.Configuration
         {
             if (Directory.Exists(configuration.IniOutputPath) == false)
             {
-                // Sets both this instance and the loaded one; if the dialog is cancelled the path
-                // may become empty and is still saved by the unconditional save below.
-                IniOutputPath = configuration.IniOutputPath = Utilities.FolderDialogBrowser("Select CAM output folder.");
+                // Sets both this instance and the loaded one; if the dialog is cancelled the stored
+                // path is kept and is still saved by the unconditional save below.
+                string selectedPath = Utilities.FolderDialogBrowser("Select CAM output folder.");
+                if (string.IsNullOrEmpty(selectedPath) == false)
+                {
+                    IniOutputPath = configuration.IniOutputPath = selectedPath;
+                }
                 if (string.IsNullOrEmpty(configuration.IniOutputPath) == false && Directory.Exists(configuration.IniOutputPath))
                 {
                     SaveConfigurationFile();
