@@ -429,7 +429,7 @@ Public Class Border
                     If strTexture = "" Then
                         strTexture = "255, 0, 0"
                     End If
-                    If Not m_cPanel.ApplyTexture Then
+                    If m_cPanel IsNot Nothing AndAlso Not m_cPanel.ApplyTexture Then
                         ResetColorStatus()
                     Else
                         '=== Recupera le caratteristiche della faccia
@@ -804,9 +804,9 @@ Public Class Border
                     ' Colouring runs after the attributes are written. A default texture it puts
                     ' into an empty m_strTexture reaches the stored set only on the next write.
                     UpdateColorStatus(m_bIsActive)
-                    ' This goes through m_cPanel. SetCustomDataBorders runs only if this call
-                    ' succeeds.
-                    m_cPanel.IShapePanel.update()
+                    ' This goes through m_cPanel and is skipped for a Generic panel.
+                    ' SetCustomDataBorders runs only if this call succeeds.
+                    If m_cPanel IsNot Nothing Then m_cPanel.IShapePanel.update()
                     SetCustomDataBorders()
                 End If
             End If
@@ -982,6 +982,7 @@ Public Class Border
                     ' The start point, the arc's mid point and the middle of the chord form a
                     ' right triangle, so this leg is the arc's height above its chord. lBulge is
                     ' that height divided by the chord.
+                    If adjacent = 0 Then Return Math.PI * hypotenuse
                     Dim opposite As Double = Math.Sqrt(hypotenuse * hypotenuse - ((adjacent / 2) * (adjacent / 2)))
 
                     lBulge = opposite / adjacent
@@ -1194,9 +1195,9 @@ Public Class Border
                     m_iStartPlaceMode = GetAttrib(cIZAttributeSet, "StartPlaceMode")
                     m_iEndPlaceMode = GetAttrib(cIZAttributeSet, "EndPlaceMode")
                     sTempTrattamenti = GetAttrib(cIZAttributeSet, "Treatments")
-                    ' The writer ends every treatment with ";", so the split array always ends
-                    ' with an empty entry.
-                    m_strTreatments = sTempTrattamenti.Split(Chr(59))
+                    ' The writer ends every treatment with ";", so empty entries are dropped
+                    ' from the split.
+                    m_strTreatments = sTempTrattamenti.Split(New Char() {Chr(59)}, StringSplitOptions.RemoveEmptyEntries)
 
                     sCoordPosizNoda = GetAttrib(cIZAttributeSet, "NormalVector")
                     aCoordPosizNoda = Split(sCoordPosizNoda, ";")

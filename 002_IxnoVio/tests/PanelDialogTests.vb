@@ -93,6 +93,9 @@ Public Class PanelDialogTests
             Assert.Equal({"White", "White", "White", "White"}, {1, 2, 3, 4}.Select(Function(i) part.Properties.GetValueByName("Border" & i).ToString()))
             Assert.Equal("Lacquering", applied)
             Assert.Contains("Lacquering", part.Attributes.Sets("Border_1")("Treatments").AttributeValue.ToString())
+            ' Read back and written again, the treatments stay as they were.
+            Edit(host, part, Sub(d) d.btnOk.PerformClick())
+            Assert.Equal("Lacquering;", part.Attributes.Sets("Border_1")("Treatments").AttributeValue)
         End Using
     End Sub
 
