@@ -956,8 +956,8 @@ Public Class Cover
                 Else
                     oTexture.Projection.Rotation = 0
                 End If
-                m_cPanel.PanelIZElement.SetDirtyFlag(eZDirtyFlag.Z_DIRTY_GRAPHICS)
-                Dim oIZSc As IZSceneDoc = CType(m_cPanel.PanelIZElement.Application.ActiveDoc, IZSceneDoc)
+                CType(oIZPart, IZElement).SetDirtyFlag(eZDirtyFlag.Z_DIRTY_GRAPHICS)
+                Dim oIZSc As IZSceneDoc = CType(CType(oIZPart, IZElement).Application.ActiveDoc, IZSceneDoc)
                 oIZSc.Update()
                 oIZSc.Redraw()
             End If
@@ -1009,8 +1009,8 @@ Public Class Cover
                     oTexture.Projection.Rotation = 0
 
                 End If
-                m_cPanel.PanelIZElement.SetDirtyFlag(eZDirtyFlag.Z_DIRTY_GRAPHICS)
-                Dim oIZSc As IZSceneDoc = CType(m_cPanel.PanelIZElement.Application.ActiveDoc, IZSceneDoc)
+                CType(oIZPart, IZElement).SetDirtyFlag(eZDirtyFlag.Z_DIRTY_GRAPHICS)
+                Dim oIZSc As IZSceneDoc = CType(CType(oIZPart, IZElement).Application.ActiveDoc, IZSceneDoc)
                 oIZSc.Update()
                 oIZSc.Redraw()
             End If
