@@ -165,8 +165,8 @@ Partial Module GenShapes
             ' dAngle is written into the text as its current value, so the angle does not follow
             ' later parameter changes. Example: S=10, dAngle=0.5 (System.Math takes radians) gives
             ' x≈8.776 and y≈H+4.794.
-            objProfile.Variable(1, i).Expression = "Parent\Parent\shape1\Params\S * COS(" & dAngle & ") "
-            objProfile.Variable(2, i).Expression = "Parent\Parent\shape1\Params\H + Parent\Parent\shape1\Params\S * SIN(" & dAngle & ")"
+            objProfile.Variable(1, i).Expression = "Parent\Parent\shape1\Params\S * COS(" & dAngle.ToString(System.Globalization.CultureInfo.InvariantCulture) & ") "
+            objProfile.Variable(2, i).Expression = "Parent\Parent\shape1\Params\H + Parent\Parent\shape1\Params\S * SIN(" & dAngle.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
 
         End If
         i = 3
@@ -175,8 +175,8 @@ Partial Module GenShapes
             objProfile.Variable(2, i).Expression = "0"
         Else
 
-            objProfile.Variable(1, i).Expression = "Parent\Parent\shape1\Params\S * COS(" & dAngle & ") "
-            objProfile.Variable(2, i).Expression = "-Parent\Parent\shape1\Params\S * SIN(" & dAngle & ") "
+            objProfile.Variable(1, i).Expression = "Parent\Parent\shape1\Params\S * COS(" & dAngle.ToString(System.Globalization.CultureInfo.InvariantCulture) & ") "
+            objProfile.Variable(2, i).Expression = "-Parent\Parent\shape1\Params\S * SIN(" & dAngle.ToString(System.Globalization.CultureInfo.InvariantCulture) & ") "
         End If
 
     End Sub
