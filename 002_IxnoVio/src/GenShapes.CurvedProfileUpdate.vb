@@ -109,16 +109,16 @@ Partial Module GenShapes
                 objCurve.Variable(1, j).Expression = "Parent\Parent\shape1\Params\S "
                 objCurve.Variable(2, j).Expression = "Parent\Parent\shape1\Params\H"
             Else
-                objCurve.Variable(1, j).Expression = "Parent\Parent\shape1\Params\S * COS(" & dAngle & ")  "
-                objCurve.Variable(2, j).Expression = "Parent\Parent\shape1\Params\H + Parent\Parent\shape1\Params\S * SIN(" & dAngle & ")"
+                objCurve.Variable(1, j).Expression = "Parent\Parent\shape1\Params\S * COS(" & dAngle.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")  "
+                objCurve.Variable(2, j).Expression = "Parent\Parent\shape1\Params\H + Parent\Parent\shape1\Params\S * SIN(" & dAngle.ToString(System.Globalization.CultureInfo.InvariantCulture) & ")"
             End If
             j = 3
             If dAngle = 0 Then
                 objCurve.Variable(1, j).Expression = "Parent\Parent\shape1\Params\S "
                 objCurve.Variable(2, j).Expression = "0"
             Else
-                objCurve.Variable(1, j).Expression = "Parent\Parent\shape1\Params\S * COS(" & dAngle & ") "
-                objCurve.Variable(2, j).Expression = "-Parent\Parent\shape1\Params\S * SIN(" & dAngle & ") "
+                objCurve.Variable(1, j).Expression = "Parent\Parent\shape1\Params\S * COS(" & dAngle.ToString(System.Globalization.CultureInfo.InvariantCulture) & ") "
+                objCurve.Variable(2, j).Expression = "-Parent\Parent\shape1\Params\S * SIN(" & dAngle.ToString(System.Globalization.CultureInfo.InvariantCulture) & ") "
             End If
         End If
     End Sub
