@@ -171,6 +171,7 @@ Module GenShapes
                     compTriPathSweep = triShape.Components(EyeShapeComponentTypes.triPathSweep).Item(1)
                     ProfileObj = compTriPathSweep.Profile
                     Utils.SetShapeRotation(tSweepProfile, 0, 0, 0, 0)
+                    CreateCurvedSweepShapePanelUsingCustomPath = triShape
                 End If
             End If
         Catch ex As Exception
