@@ -171,6 +171,7 @@ Partial Public Class Generic
                         If m_dblH = 0 Then m_dblH = m_dblL
                         GetPanelCoverBorderInfo(False)
                     Catch ex As Exception
+                        System.Windows.Forms.MessageBox.Show(ex.Message, "Jalsario", System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Stop)
                         Exit Sub
                     End Try
                     Dim frmMag As New dlgGeneric
