@@ -531,9 +531,9 @@ Partial Public Class Generic
 
             ' GETS THE CUSTOM PROPERTIES OF THE PART
             Dim cIZCustPropMgr As interop.ICApiIronCAD.IZCustomPropMgr = m_cIZPanelElm.Item(True)
-            ' This gives indices 0 to 35, so at most 36 custom properties fit. A 37th raises an
-            ' exception and the function returns False. Any earlier contents are discarded.
-            ReDim m_tDCustoms(35)
+            ' This gives at least indices 0 to 35, growing to fit every custom property.
+            ' Any earlier contents are discarded.
+            ReDim m_tDCustoms(Max(35, cIZCustPropMgr.Count - 1))
             For i As Integer = 0 To cIZCustPropMgr.Count - 1
                 Dim strTitle As String = ""
                 Dim strValue As Object = Nothing
