@@ -364,7 +364,7 @@ Partial Public Class Generic
         ' Shapes are deleted from the highest index down, so the indices still to visit stay valid
         ' as the collection shrinks.
         If m_objTmpAssembly.Components(EyeShapeComponentTypes.triGroup).Item(1).Shapes.Count() > iRow Then
-            For iIndex = m_objTmpAssembly.Components(EyeShapeComponentTypes.triGroup).Item(1).Shapes.Count() To iRow Step -1
+            For iIndex = m_objTmpAssembly.Components(EyeShapeComponentTypes.triGroup).Item(1).Shapes.Count() To iRow + 1 Step -1
                 'Remove shape if exists
                 oPartEventTmp.DeleteShape(m_objTmpAssembly.Components(EyeShapeComponentTypes.triGroup).Item(1).Shapes.Item(iIndex))
             Next
