@@ -16,10 +16,11 @@ Module HighDpiHelper
     End Sub
 
     Public Sub GetCurrentDpiScale(container As Control, ByRef Xscale As Single, ByRef Yscale As Single)
-        Dim g As Graphics = container.CreateGraphics()
-        ' Unlike GetDpiScale, this reports both axes separately.
-        Xscale = g.DpiX / 96
-        Yscale = g.DpiY / 96
+        Using g As Graphics = container.CreateGraphics()
+            ' Unlike GetDpiScale, this reports both axes separately.
+            Xscale = g.DpiX / 96
+            Yscale = g.DpiY / 96
+        End Using
     End Sub
 
     Public Sub AdjustImageListToDpiScale(container As Control, cImageList As ImageList)
