@@ -182,9 +182,9 @@ Partial Public Class Pannello
 
                     Dim _strDeps As String = CStr(GetAttrib(cIZAttrSet, "Departments"))
 
-                    ' Split keeps the trailing separator's empty entry: "A;B;" gives {"A", "B",
-                    ' ""}, and an empty or missing value gives {""}.
-                    m_strDepartments = _strDeps.Split(";")
+                    ' Empty entries are dropped: "A;B;" gives {"A", "B"}, and an empty or missing
+                    ' value gives an empty array.
+                    m_strDepartments = _strDeps.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
 
                     GetPanelAttributes = True
                 End If
@@ -424,6 +424,7 @@ Partial Public Class Pannello
                 End If
             Next nIndex
 
+            Return True
         Catch ex As Exception
         End Try
     End Function
