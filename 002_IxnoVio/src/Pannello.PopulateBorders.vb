@@ -101,8 +101,7 @@ Partial Public Class Pannello
             'Step 2 find the panel faces (Canv1 and Canv2 and Canv3)
             objFaces = m_cIZBody.GetFaceIds
 
-            ' Holds at most three main faces; a fourth match overflows the array and the exception
-            ' is swallowed by the outer Catch.
+            ' Starts with three slots for the main faces and grows when more faces match.
             ReDim ArrayFaces(2)
 
             refPoint = Nothing
@@ -125,6 +124,7 @@ Partial Public Class Pannello
                     dHeightFace0 = dHeightFace0 * 1000
 
 
+                    If iCount2 > UBound(ArrayFaces) Then ReDim Preserve ArrayFaces(iCount2)
                     ArrayFaces(iCount2) = objFaces(i)
                     iCount2 = iCount2 + 1
 
@@ -153,9 +153,9 @@ Partial Public Class Pannello
             End If
 
             iLeft = 0
-            ' Only the second main face is used; with fewer than two matches this stays 0 and no
-            ' borders are built.
+            ' The second main face is used; with fewer than two matches the first one is used.
             iCente = ArrayFaces(1)
+            If iCente = 0 Then iCente = ArrayFaces(0)
             If iCente > 0 Then
 
                 objOuterFaces = zBodyFace.GetOuterEdgeIds(iCente)
