@@ -190,7 +190,7 @@ Partial Public Class Pannello
         If m_objTmpAssembly.Components(IronCADCOMInterop.EyeShapeComponentTypes.triGroup).Item(1).Shapes.Count > iHilightTriEdgeIndex Then
             ' Deleting from the highest index down keeps lower indexes valid as the collection
             ' shrinks.
-            For k As Integer = m_objTmpAssembly.Components(IronCADCOMInterop.EyeShapeComponentTypes.triGroup).Item(1).Shapes.Count To iHilightTriEdgeIndex Step -1
+            For k As Integer = m_objTmpAssembly.Components(IronCADCOMInterop.EyeShapeComponentTypes.triGroup).Item(1).Shapes.Count To iHilightTriEdgeIndex + 1 Step -1
                 sc.DeleteShape(m_objTmpAssembly.Components(IronCADCOMInterop.EyeShapeComponentTypes.triGroup).Item(1).Shapes.Item(k))
             Next
             m_objTmpAssembly.Page.Update()
