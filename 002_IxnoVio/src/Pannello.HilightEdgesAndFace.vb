@@ -200,7 +200,7 @@ Partial Public Class Pannello
             If m_objTmpAssembly.Components(IronCADCOMInterop.EyeShapeComponentTypes.triGroup).Item(1).Shapes.Count > iIndexArrowShape Then
                 ' Deleting from the highest index downwards keeps the indices of shapes still to
                 ' be deleted unchanged.
-                For j As Integer = m_objTmpAssembly.Components(IronCADCOMInterop.EyeShapeComponentTypes.triGroup).Item(1).Shapes.Count To iIndexArrowShape Step -1
+                For j As Integer = m_objTmpAssembly.Components(IronCADCOMInterop.EyeShapeComponentTypes.triGroup).Item(1).Shapes.Count To iIndexArrowShape + 1 Step -1
                     _SceneUtil.DeleteShape(m_objTmpAssembly.Components(IronCADCOMInterop.EyeShapeComponentTypes.triGroup).Item(1).Shapes.Item(j))
                 Next
                 ' The page is refreshed only when shapes were deleted; placed arrows are refreshed
