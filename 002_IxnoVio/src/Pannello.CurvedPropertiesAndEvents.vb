@@ -81,7 +81,7 @@ Partial Public Class Pannello
                 ' With -1 the side lines follow the arc angle and the length is measured at radius
                 ' plus S. Otherwise the lines get angle 0.
                 If m_iAngleLat = -1 Then
-                    GenShapes.updateLinesofCurvedProfile(m_objShapePanel, m_dblH, m_dblS, m_dAngle, iDirection)
+                    GenShapes.updateLinesofCurvedProfile(m_objShapePanel, m_dblH, m_dblS, m_dAngle * iDirection, iDirection)
                     m_dArcLen = (Math.PI / 180) * (m_dRadius + m_dblS) * m_dAngle * 2 * 180 / Math.PI
                 Else
                     GenShapes.updateLinesofCurvedProfile(m_objShapePanel, m_dblH, m_dblS, 0, iDirection)
