@@ -248,6 +248,7 @@ Partial Public Class Pannello
             Dim dlgConfigInfo As New dlgConfigInfo
             dlgConfigInfo.ConfigID = lID
             dlgConfigInfo.ShowDialog()
+            DisplayConfiguration = True
 
         End If
     End Function
