@@ -84,7 +84,7 @@ Partial Public Class Pannello
                         With m_cIZPanelElm.CustomPropertyMgr(True)
                             Try
                                 strRetValue = .GetValueByName("GARDENIA_IDCODE")
-                                m_strCodice = strRetValue
+                                If strRetValue <> "" Then m_strCodice = strRetValue
                             Catch ex As Exception
 
                             End Try
@@ -454,10 +454,10 @@ Partial Public Class Pannello
                     dQty = 1
                     getQuantity = True
                 Case 1 'Lineare metri
-                    dblAreaL = dblL
+                    dblAreaL = dblL / 1000
                     Dim lineare As Double = dblAreaL
 
-                    ' Waste is a percentage of the oversized length, e.g. 1500 with 10 gives 1650.
+                    ' Waste is a percentage of the oversized length, e.g. 1500 mm with 10 gives 1.65.
                     dQty = lineare + (lineare * m_dDiscard / 100)
                     getQuantity = True
 

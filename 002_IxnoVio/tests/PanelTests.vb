@@ -21,6 +21,9 @@ Public Class PanelTests
             Assert.Equal("Chipboard", part.Attributes.Sets("GARDENIAPanello")("Material").AttributeValue)
             Assert.Equal("600", part.Properties.GetValueByName("GARDENIA_PAN_L").ToString())
             Assert.Equal(0.4 * 0.6 * 1.1 * 10.2, panel.GetTotalPrice(), 6)
+            ' Per linear metre the 600 mm length counts as 0.6 m.
+            panel.UnitOfMeasure = 1
+            Assert.Equal(0.6 * 1.1 * 10.2, panel.GetTotalPrice(), 6)
             Assert.Equal("", host.All)
         End Using
     End Sub
