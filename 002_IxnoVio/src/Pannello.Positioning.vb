@@ -243,7 +243,9 @@ Partial Public Class Pannello
         ' replaced by a 180 turn about the normal, taken into the parent frame. dX, dY and dz were
         ' already read, so the translation is kept.
         If cVecPosOrientation.GetColinearStatus(cVecHitNormOrientation) = ICVector4d.ICColinearStatus.IC_VEC_COLINEAR_OPPOSITE Then
+            Dim cVecParentOrigin As ICVector4d = cMatBaseVecConstraint.MultiplyByPoint(cVecBase)
             cVecPosOrientation = cMatBaseVecConstraint.MultiplyByPoint(cVecPosOrientation)
+            cVecPosOrientation.SetPosition(cVecPosOrientation.X - cVecParentOrigin.X, cVecPosOrientation.Y - cVecParentOrigin.Y, cVecPosOrientation.Z - cVecParentOrigin.Z)
             cMatBase.SetRotationAboutArbitraryAxis(cVecPosOrientation, 180, True)
             cMatBase.GetAxisAndAngle(dRX, dRY, dRz, dAngleRad)
         End If
