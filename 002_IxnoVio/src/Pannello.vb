@@ -851,6 +851,7 @@ Partial    Public Class Pannello
             ' Worked example with H = 600 and radius 500: beta 0.6, half-angle asin(0.6) ≈ 0.6435
             ' rad, chord height 500 − 500·cos ≈ 100.
             Dim betaAngle As Double = m_dblH / 2 / dRadius
+            If betaAngle > 1 Then Return False
             ' Atan(x / Sqrt(1 − x²)) is Asin(x), so m_dAngle is the half-angle in radians of the
             ' arc that spans H.
             m_dAngle = Atan(betaAngle / Sqrt(-betaAngle * betaAngle + 1))
