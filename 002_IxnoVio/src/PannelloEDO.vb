@@ -208,7 +208,8 @@ Public Class PannelloEDO
                         aPt(2) = piPosizioneZ.Z
 
                         Dim dXMinLoc As Double, dYMinLoc As Double, dZMinLoc As Double
-                        Dim cImage As stdole.IPictureDisp = ConvertImage.Convert(My.Resources.BorderRef)
+                        Dim oBorderRefImg = My.Resources.BorderRef
+                        Dim cImage As stdole.IPictureDisp = ConvertImage.Convert(oBorderRefImg)
                         Dim iHandleBitmap As Long = cImage.Handle
                         Dim cElemZ As ICApiIronCAD.IZSceneElement = piElement
                         Dim oOrigMath2 As ICApiIronCAD.ZMathMatrix = New ICApiIronCAD.ZMathMatrix
@@ -219,7 +220,7 @@ Public Class PannelloEDO
                         oOrigMath2.GetTranslation(dXMinLoc, dYMinLoc, dZMinLoc)
                         Dim iXToView As Long, iYToView As Long
                         piRender.XformWorldToView(dXMinLoc, dYMinLoc, dZMinLoc, iXToView, iYToView)
-                        piRender.DrawBitmap2D(iHandleBitmap, iXToView - 7, iYToView - 8, iXToView + cImage.Width, iYToView - cImage.Height, Drawing.Color.Black.ToArgb)
+                        piRender.DrawBitmap2D(iHandleBitmap, iXToView - 7, iYToView - 8, iXToView + oBorderRefImg.Width, iYToView - oBorderRefImg.Height, Drawing.Color.Black.ToArgb)
 
                     End If
 
@@ -641,6 +642,8 @@ Public Class PannelloEDO
                     Else
                         Exit For
                     End If
+                Else
+                    Exit For
                 End If
             Next
 
@@ -914,6 +917,7 @@ Public Class PannelloEDO
             regkey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng\\")
             If regkey IsNot Nothing Then
                 Dim iMarax As Object = regkey.GetValue("InfoForSelectedPanels")
+                regkey.Close()
                 If iMarax IsNot Nothing Then
                     iMax = iMarax
                     Return iMax
