@@ -191,6 +191,8 @@ Partial Public Class Pannello
         Dim lParIndex As Long
         Dim o As Object
 
+        If m_objShapePanel Is Nothing Then Return False
+
         If m_objShapePanel.Components(EyeShapeComponentTypes.triParameters).Count > 0 Then
             o = m_objShapePanel.Components(EyeShapeComponentTypes.triParameters).Item(1)
             If Not o Is Nothing Then
