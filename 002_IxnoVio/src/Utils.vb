@@ -34,6 +34,7 @@ Module Utils
         Try
             Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\JalsarioEng\\")
             If Not regKey Is Nothing Then strLanguage = regKey.GetValue("Language")
+            If Not regKey Is Nothing Then regKey.Close()
             If strLanguage <> "" Then
                 Thread.CurrentThread.CurrentUICulture = New System.Globalization.CultureInfo(strLanguage)
             End If
@@ -144,6 +145,7 @@ Module Utils
 
         Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng")
         If Not regKey Is Nothing Then GetAppFolder = regKey.GetValue("ApplDir")
+        If Not regKey Is Nothing Then regKey.Close()
     End Function
 
 
@@ -158,6 +160,7 @@ Module Utils
 
         Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng\\")
         If Not regKey Is Nothing Then GetPanelFolder = regKey.GetValue("PanelDir")
+        If Not regKey Is Nothing Then regKey.Close()
     End Function
 
     '******************************************************************************************
@@ -171,6 +174,7 @@ Module Utils
 
         Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng\\")
         If Not regKey Is Nothing Then GetCabinetFolder = regKey.GetValue("CabinetDir")
+        If Not regKey Is Nothing Then regKey.Close()
     End Function
 
     '******************************************************************************************
@@ -184,6 +188,7 @@ Module Utils
         GetComboMaterialDropDownStyle = 0
         Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng\\")
         If Not regKey Is Nothing Then GetComboMaterialDropDownStyle = regKey.GetValue("ComboMaterialDropDownStyle")
+        If Not regKey Is Nothing Then regKey.Close()
     End Function
 
     '******************************************************************************************
@@ -197,6 +202,7 @@ Module Utils
         Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng\\")
         If Not regKey Is Nothing Then
             GetColorOfNoBorderedEdges = regKey.GetValue("ColorOfNoBorderedEdges")
+            regKey.Close()
         Else
         End If
     End Function
@@ -210,6 +216,7 @@ Module Utils
     Public Sub SetColorOfNoBorderedEdges(ByVal strColor As String)
         Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng\\", True)
         If Not regKey Is Nothing Then regKey.SetValue("ColorOfNoBorderedEdges", strColor, Microsoft.Win32.RegistryValueKind.String)
+        If Not regKey Is Nothing Then regKey.Close()
     End Sub
 
 
@@ -224,6 +231,7 @@ Module Utils
         Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng\\")
         If Not regKey Is Nothing Then
             GetColorOfBorderedEdges = regKey.GetValue("ColorOfBorderedEdges")
+            regKey.Close()
         Else
         End If
     End Function
@@ -237,6 +245,7 @@ Module Utils
     Public Sub SetColorOfBorderedEdges(ByVal strColor As String)
         Dim regKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng\\", True)
         If Not regKey Is Nothing Then regKey.SetValue("ColorOfBorderedEdges", strColor, Microsoft.Win32.RegistryValueKind.String)
+        If Not regKey Is Nothing Then regKey.Close()
     End Sub
 
     '******************************************************************************************
@@ -1043,7 +1052,7 @@ Module Utils
                 If strTexture.Contains("[") Then
                     iColor = GetColorInTextureString(strTexture)
                     Dim ipos As Integer = strTexture.IndexOf("[")
-                    strTexture = strTexture.Substring(0, ipos - 1)
+                    If ipos > 0 Then strTexture = strTexture.Substring(0, ipos).TrimEnd()
                 End If
 
                 Dim strPth1 As String = ""
@@ -1115,7 +1124,7 @@ Module Utils
             Dim ipos1 As Integer = strTexture.IndexOf("]")
             Dim strCol As String = strTexture.Substring(ipos + 1, ipos1 - ipos - 1)
             Dim arr() As String = Split(strCol, ",")
-            If arr.Length > 1 Then
+            If arr.Length > 2 Then
                 Dim r, g, b As Integer
                 r = Val(arr(0))
                 g = Val(arr(1))
@@ -1166,7 +1175,7 @@ Module Utils
     Public Function EvaluateExpression(ByVal command As String, Optional ByVal dH As Double = 0, Optional ByVal dL As Double = 0, Optional ByVal dS As Double = 0) As Double
         If command = "" Then Return 0
         If command.Trim = "" Then Return 0
-        If command.Contains(" ") = False Then Return Val(command)
+        If IsNumeric(command) Then Return Val(command)
 
         ' Make a new instance of the provider.
         Dim provider As New VBCodeProvider
