@@ -833,8 +833,8 @@ Imports System.Runtime.InteropServices.ComTypes
         bResult = GetPanelAttributes(cIZelm)
         If bResult = True Then
             'leggo custom
+            m_cIZPanelElm = cIZelm
             If GetBOMInformation() = True Then
-                m_cIZPanelElm = cIZelm
                 GetPanelFromIZelement = Me
             Else
                 'errore custom data
@@ -1547,7 +1547,7 @@ Imports System.Runtime.InteropServices.ComTypes
             bResult = False
             Exit Function
         End Try
-        Return True
+        Return bResult
     End Function
 
     ''' <summary>
