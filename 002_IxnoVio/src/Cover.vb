@@ -803,7 +803,7 @@ Public Class Cover
                     Me.m_strPositionNote = CStr(GetAttrib(oIZAttrSet, "PositionNode"))
 
                     strPsn = CStr(GetAttrib(oIZAttrSet, "Treatments"))
-                    Me.m_strTreatments = strPsn.Split(New Char() {";"c})
+                    Me.m_strTreatments = strPsn.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
 
                     strVector = CStr(GetAttrib(oIZAttrSet, "FaceNormalVector"))
                     strAvector = Split(strVector, ";")

@@ -72,9 +72,9 @@ Partial Public Class Generic
                     m_iSensoVena = GetAttrib(cAttrSet, "GrainDirection")
                     'Departments
                     Dim strDepartments As String = GetAttrib(cAttrSet, "Departments")
-                    ' An empty Departments value gives a one-element array holding "", not an
-                    ' empty array; "A;B" gives {"A","B"}.
-                    m_strDepartments = strDepartments.Split(";"c)
+                    ' Empty entries are dropped, so "A;B;" gives {"A","B"} and an empty value
+                    ' gives an empty array.
+                    m_strDepartments = strDepartments.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
 
                     ' Val turns a missing or non-numeric reference into 0 (Val("12x") gives 12).
                     ' The inner Try keeps a failure here from making the whole read return False.

@@ -57,7 +57,7 @@ Partial Public Class Generic
             m_strMaterialType = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triName, 18).Value
             m_strCategory = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triName, 19).Value
             Dim strDepartments As String = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triName, 20).Value
-            m_strDepartments = strDepartments.Split(";")
+            m_strDepartments = strDepartments.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
             m_iUnitOfMeasure = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triNumber, 91).Value
             m_bApplyTexture = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triNumber, 92).Value
             m_iIDOverDimH = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triNumber, 85).Value

@@ -81,7 +81,7 @@ Partial Public Class Pannello
         m_strMaterialType = v.Variable(N, 18).Value
         m_strCategory = v.Variable(N, 19).Value
         m_strCatMaterial = v.Variable(N, 77).Value
-        m_strDepartments = CStr(v.Variable(N, 20).Value & "").Split(";"c)
+        m_strDepartments = CStr(v.Variable(N, 20).Value & "").Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
         m_bFixedL = v.Variable(D, 160).Value
         m_bFixedH = v.Variable(D, 161).Value
         m_bFixedS = v.Variable(D, 162).Value

@@ -1253,8 +1253,8 @@ Imports System.Runtime.InteropServices.ComTypes
             m_strCategory = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triName, 19).Value
             Dim strDepartments As String = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triName, 20).Value
             ' SetPanelData writes each department followed by ";", so {"A","B"} is stored as
-            ' "A;B;" and comes back as {"A","B",""}. An empty slot comes back as {""}.
-            m_strDepartments = strDepartments.Split(";")
+            ' "A;B;" and comes back as {"A","B"}. An empty slot comes back as {}.
+            m_strDepartments = strDepartments.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
             m_iUnitOfMeasure = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triNumber, 91).Value
             m_bApplyTexture = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triNumber, 92).Value
             m_iIDOverDimH = objVariable.Variable(IronCADCOMInterop.EyeVariableComponentVariables.triNumber, 85).Value
@@ -1515,7 +1515,7 @@ Imports System.Runtime.InteropServices.ComTypes
                     m_dDiscard = GetAttrib(objAttributeSet, "Discard")
                     m_iSensoVena = GetAttrib(objAttributeSet, "GrainDirection")
                     Dim strDepartments As String = GetAttrib(objAttributeSet, "Departments")
-                    m_strDepartments = strDepartments.Split(";")
+                    m_strDepartments = strDepartments.Split(New Char() {";"c}, StringSplitOptions.RemoveEmptyEntries)
                     bResult = True
                 End If
             End If
