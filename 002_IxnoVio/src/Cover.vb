@@ -657,9 +657,9 @@ Public Class Cover
                         dQty = 1
                         getQuantity = True
                     Case 1 'caso unita metro lineale
-                        ' Discard is a percentage added on top of the size. For example L=2000
-                        ' with Discard 10 gives 2200.
-                        dQty = dL + dL * Me.m_dDiscard / 100
+                        ' Discard is a percentage added on top of the size, in metres. For
+                        ' example L=2000 with Discard 10 gives 2.2.
+                        dQty = (dL + dL * Me.m_dDiscard / 100) / 1000
                         getQuantity = True
                     Case 2 'caso unita m2
                         Dim dOperazione As Double

@@ -362,10 +362,10 @@ Partial Public Class Generic
             Case 0
                 '0 = EMPTY
                 dQty = 1
-            ' Example: cut length 800 with discard 5 gives 840.
+            ' Example: cut length 800 with discard 5 gives 0.84 metres.
             Case 1
                 '1 = PIECE
-                dQty = dMisuraL + (dMisuraL * m_dDiscard / 100)
+                dQty = (dMisuraL + (dMisuraL * m_dDiscard / 100)) / 1000
             Case 2
                 ' 2 = SURFACE MTQ
                 dmtLX = dMisuraH * dMisuraL / 1000000

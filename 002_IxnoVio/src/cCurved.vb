@@ -864,14 +864,14 @@ Imports System.Runtime.InteropServices.ComTypes
 
         If (getMisuraSezionataOfPanel(dHMis, dLMis, dSMis) = True) Then
             ' Under unit 2, H 2000, L 600 and Discard 10 give 1.2 + 0.12 = 1.32. Under unit 1
-            ' the cut length is used as is, so 500 with Discard 10 gives 550. Any other unit
+            ' the cut length is taken in metres, so 500 with Discard 10 gives 0.55. Any other unit
             ' returns False, and GetTotalPrice then gives 0.
             Select Case (m_iUnitOfMeasure)
                 Case 0
                     dQty = 1
                     getQuantity = True
                 Case 1 'ml
-                    dQty = dLMis
+                    dQty = dLMis / 1000
                     dQty += ((dQty * m_dDiscard) / 100)
                     getQuantity = True
                 Case 2 'mq
