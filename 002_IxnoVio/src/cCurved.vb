@@ -1171,10 +1171,9 @@ Imports System.Runtime.InteropServices.ComTypes
             Dim cIZPartPropMgr As interop.ICApiIronCAD.IZCustomPropMgr
             cIZPartPropMgr = m_cIZPanelElm.Item(True)
 
-            ' There are 36 slots (0 to 35), indexed by each property's position. A part with
-            ' more custom properties fails on the index, the method returns False, and the
-            ' constructors then drop the part.
-            ReDim m_tDCustoms(35)
+            ' There are at least 36 slots (0 to 35), indexed by each property's position, and
+            ' one for every custom property of the part.
+            ReDim m_tDCustoms(Max(35, cIZPartPropMgr.Count - 1))
             For iPartCustNum = 0 To cIZPartPropMgr.Count - 1
                 Dim strCustName As String = ""
                 Dim objCustVal As Object = Nothing
