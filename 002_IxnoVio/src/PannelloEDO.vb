@@ -916,10 +916,10 @@ Public Class PannelloEDO
             Dim regkey As Microsoft.Win32.RegistryKey
             regkey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\\Prirevo\\JalsarioEng\\")
             If regkey IsNot Nothing Then
-                Dim iMarax As Object = regkey.GetValue("InfoForSelectedPanels")
+                Dim oRegValue As Object = regkey.GetValue("InfoForSelectedPanels")
                 regkey.Close()
-                If iMarax IsNot Nothing Then
-                    iMax = iMarax
+                If oRegValue IsNot Nothing Then
+                    iMax = oRegValue
                     Return iMax
                 End If
             End If
