@@ -63,6 +63,11 @@ namespace IcSolvatia.Tests
                 host.Click("RemoveDrill", "Back");
                 Assert.DoesNotContain(host.Element("Back").Children, c => c.Name == "Drill hole");
                 Assert.Contains("Remove Drill operation completed successfully!", host.Dialogs.All);
+
+                // With nothing selected the top-level parts are not drilled; the query drills the panels.
+                host.Click("ApplyDrill");
+                Assert.DoesNotContain(host.Element("Door").Children, c => c.Name == "Drill hole");
+                Assert.Single(host.Element("Back").Children, c => c.Name == "Drill hole");
             }
         }
     }

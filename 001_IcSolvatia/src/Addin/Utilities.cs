@@ -73,7 +73,8 @@ namespace IcSolvatia.Addin
             if (izSelectionMgr != null)
             {
                 object[] izSelectedElements = (object[])izSelectionMgr.GetSelectedElements();
-                if (izSelectedElements.Length == 0)
+                bool isSceneChildren = izSelectedElements.Length == 0;
+                if (isSceneChildren)
                 {
                     izSelectedElements = (object[])izSceneDoc.GetChildElements();
                 }
@@ -120,10 +121,13 @@ namespace IcSolvatia.Addin
                         }
                     }
 
-                    // izSelectedElements was reassigned to the scene children when the selection
-                    // was empty, so its length can only be zero here if the scene itself has no
-                    // children.
-                    if (izSelectedElements.Length == 0)
+                    if (isMaster)
+                    {
+                        continue;
+                    }
+
+                    // With an empty selection the scene children are searched for HW drill parts.
+                    if (isSceneChildren)
                     {
                         if (izElement.Type == eZElementType.Z_ELEMENT_ASSEMBLY && AssemblyHasPartsWithHWDrill(izElement))
                         {
