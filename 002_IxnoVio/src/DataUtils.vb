@@ -389,7 +389,7 @@ Module DataUtils
                         If strMaterialData.StartsWith("[Types]") = True Then
                             ' Each [Types] line is "type;..."; the first field is listed.
                             Do
-                                strMaterialData = cMaterialFile.ReadLine.Trim
+                                strMaterialData = cMaterialFile.ReadLine?.Trim
                                 If (strMaterialData IsNot Nothing) Then
                                     If strMaterialData.StartsWith("#") = False And strMaterialData.StartsWith("[") = False Then
                                         If strMaterialData.Trim() <> "" Then
@@ -597,7 +597,7 @@ Module DataUtils
                         'Cerca la sezione dei tipi
                         If strMaterialData.StartsWith("[Types]") = True Then
                             Do
-                                strMaterialData = cMaterialFile.ReadLine.Trim
+                                strMaterialData = cMaterialFile.ReadLine?.Trim
                                 If (strMaterialData IsNot Nothing) Then
                                     ' A blank line marks the end of [Types]; reaching it without a
                                     ' match returns False.
@@ -682,7 +682,7 @@ Module DataUtils
                         'Cerca la sezione dei tipi
                         If strMaterialData.StartsWith("[Types]") = True Then
                             Do
-                                strMaterialData = cMaterialFile.ReadLine.Trim
+                                strMaterialData = cMaterialFile.ReadLine?.Trim
                                 If (strMaterialData IsNot Nothing) Then
                                     ' A blank line ends the type list without a match and returns
                                     ' False.
@@ -764,7 +764,7 @@ Module DataUtils
                         'Cerca la sezione dei tipi
                         If strMaterialData.StartsWith("[Types]") = True Then
                             Do
-                                strMaterialData = cMaterialFile.ReadLine.Trim
+                                strMaterialData = cMaterialFile.ReadLine?.Trim
                                 If (strMaterialData IsNot Nothing) Then
                                     ' A blank line ends the type list without a match and returns
                                     ' False.
@@ -1049,6 +1049,7 @@ Module DataUtils
                                         End If
                                     Loop
                                 End If
+                                bRet = True
                             Else
                                 Return bRet
                             End If
@@ -1139,6 +1140,7 @@ Module DataUtils
                                         End If
                                     Loop
                                 End If
+                                bRet = True
                             Else
                                 Return bRet
                             End If
@@ -1229,6 +1231,7 @@ Module DataUtils
                                         End If
                                     Loop
                                 End If
+                                bRet = True
                             Else
                                 Return bRet
                             End If
@@ -1288,7 +1291,7 @@ Module DataUtils
                             cPanel.Texture = ""
                             cPanel.Transparency = 100
                             Do
-                                strMaterialData = cMaterialFile.ReadLine.Trim
+                                strMaterialData = cMaterialFile.ReadLine?.Trim
                                 If (strMaterialData IsNot Nothing) Then
                                     If strMaterialData = "" Then
                                         'Esce poichè non ci sono altri dati
@@ -1546,7 +1549,7 @@ Module DataUtils
                             cPanel.Texture = ""
                             cPanel.Transparency = 100
                             Do
-                                strMaterialData = cMaterialFile.ReadLine.Trim
+                                strMaterialData = cMaterialFile.ReadLine?.Trim
                                 If (strMaterialData IsNot Nothing) Then
                                     If strMaterialData = "" Then
                                         'Esce poichè non ci sono altri dati
