@@ -875,9 +875,11 @@ Public Class Border
     End Function
     ''' <summary>
     ''' Gives the length to cut (dL) and the band height (dS), each with its oversize allowance. The
-    ''' allowance expressions are evaluated with the H, L and S of m_cPanel.
+    ''' allowance expressions are evaluated with the H, L and S of the owning panel.
     ''' </summary>
     Public Function getMisuraSezionataOfBorder(ByRef dL As Double, ByRef dS As Double) As Boolean
+        Dim oPanel As Object = m_cPanel
+        If m_cGPanel IsNot Nothing Then oPanel = m_cGPanel
         If m_bIsActive Then
             Try
                 ' Option 0 adds the expression result as a length. Option 1 adds it as a
@@ -890,21 +892,21 @@ Public Class Border
                         dL = calcLenOfEdge(m_lBodyEdge)
 
                         '=== Calcola la quantità a metri lineari
-                        dL = dL + Utils.EvaluateExpression(m_strOverDimL, m_cPanel.H, dL, m_cPanel.S)
+                        dL = dL + Utils.EvaluateExpression(m_strOverDimL, oPanel.H, dL, oPanel.S)
 
                     Case 1
                         '=== Calcola la lunghezza del bordo
                         dL = calcLenOfEdge(m_lBodyEdge)
 
                         '=== Calcola la lunghezza del bordo
-                        dL = dL + ((dL * Utils.EvaluateExpression(m_strOverDimL, m_cPanel.H, dL, m_cPanel.S)) / 100)
+                        dL = dL + ((dL * Utils.EvaluateExpression(m_strOverDimL, oPanel.H, dL, oPanel.S)) / 100)
 
                     Case 2
                         '=== Calcola la lunghezza del bordo
                         dL = calcLenOfEdge(m_lBodyEdge)
 
                         '=== Calcola la quantità a metri lineari
-                        dL = dL + Utils.EvaluateExpression(m_strOverDimL, m_cPanel.H, m_cPanel.L, m_cPanel.S)
+                        dL = dL + Utils.EvaluateExpression(m_strOverDimL, oPanel.H, oPanel.L, oPanel.S)
                 End Select
                 ' The height starts from the panel's S, not from the edge. With S = 18 and a
                 ' result of 2, options 0 and 2 give 20 and option 1 gives 18.36. Any other option
@@ -916,21 +918,21 @@ Public Class Border
                         dS = calcLenOfEdge(m_lBodyEdge)
 
                         '=== Calcola la quantità a metri lineari
-                        dS = m_cPanel.S + Utils.EvaluateExpression(m_strOverDimS, m_cPanel.H, dL, m_cPanel.S)
+                        dS = oPanel.S + Utils.EvaluateExpression(m_strOverDimS, oPanel.H, dL, oPanel.S)
 
                     Case 1
                         '=== Calcola la lunghezza del bordo
                         dS = calcLenOfEdge(m_lBodyEdge)
 
                         '=== Calcola la lunghezza del bordo
-                        dS = m_cPanel.S + ((m_cPanel.S * Utils.EvaluateExpression(m_strOverDimS, m_cPanel.H, dL, m_cPanel.S)) / 100)
+                        dS = oPanel.S + ((oPanel.S * Utils.EvaluateExpression(m_strOverDimS, oPanel.H, dL, oPanel.S)) / 100)
 
                     Case 2
                         '=== Calcola la lunghezza del bordo
                         dS = calcLenOfEdge(m_lBodyEdge)
 
                         '=== Calcola la quantità a metri lineari
-                        dS = m_cPanel.S + Utils.EvaluateExpression(m_strOverDimS, m_cPanel.H, dL, m_cPanel.S)
+                        dS = oPanel.S + Utils.EvaluateExpression(m_strOverDimS, oPanel.H, dL, oPanel.S)
                 End Select
             Catch ex As Exception
                 ' Any exception, from the edge query, the expression or the panel, gives False,

@@ -685,8 +685,10 @@ Public Class Cover
     ''' </summary>
     Public Function getMisuraSezionataOfCover(ByRef dH As Double, ByRef dL As Double, ByRef dS As Double) As Boolean
 
-        ' Every branch reads m_cPanel, so a Pannello owner is needed for the values to be
-        ' computed. An option outside 0 to 2 leaves that ByRef argument as the caller passed it.
+        ' The sizes are read from the owner, the generic one if both are set, as elsewhere in
+        ' this class. An option outside 0 to 2 leaves that ByRef argument as the caller passed it.
+        Dim oPanel As Object = Me.m_cPanel
+        If Not Me.m_cGPanel Is Nothing Then oPanel = Me.m_cGPanel
         If Me.m_bIsActive = True Then
 
             Select Case Me.m_iIDOverDimH
@@ -694,55 +696,55 @@ Public Class Cover
                 ' Options 0 and 2 add the evaluated expression to the size. Option 1 treats it as
                 ' a percentage: H=600 with "5" gives 600 + 600*5/100 = 630.
                 Case 0 'misura assoluta
-                    If m_cPanel.IsCurvedPanel Then
-                        dH = m_cPanel.ArcLenght + Utils.EvaluateExpression(Me.m_strOverDimH, Me.m_cPanel.H, Me.m_cPanel.L, Me.m_dblThickness)
+                    If Me.m_cGPanel Is Nothing AndAlso m_cPanel.IsCurvedPanel Then
+                        dH = m_cPanel.ArcLenght + Utils.EvaluateExpression(Me.m_strOverDimH, oPanel.H, oPanel.L, Me.m_dblThickness)
                     Else
-                        dH = Me.m_cPanel.H + Utils.EvaluateExpression(Me.m_strOverDimH, Me.m_cPanel.H, Me.m_cPanel.L, Me.m_dblThickness)
+                        dH = oPanel.H + Utils.EvaluateExpression(Me.m_strOverDimH, oPanel.H, oPanel.L, Me.m_dblThickness)
                     End If
 
                 Case 1 'percentuale
-                    If m_cPanel.IsCurvedPanel Then
-                        dH = m_cPanel.ArcLenght + (m_cPanel.ArcLenght * Utils.EvaluateExpression(Me.m_strOverDimH, Me.m_cPanel.H, Me.m_cPanel.L, Me.m_dblThickness) / 100)
+                    If Me.m_cGPanel Is Nothing AndAlso m_cPanel.IsCurvedPanel Then
+                        dH = m_cPanel.ArcLenght + (m_cPanel.ArcLenght * Utils.EvaluateExpression(Me.m_strOverDimH, oPanel.H, oPanel.L, Me.m_dblThickness) / 100)
                     Else
-                        dH = Me.m_cPanel.H + (Me.m_cPanel.H * Utils.EvaluateExpression(Me.m_strOverDimH, Me.m_cPanel.H, Me.m_cPanel.L, Me.m_dblThickness) / 100)
+                        dH = oPanel.H + (oPanel.H * Utils.EvaluateExpression(Me.m_strOverDimH, oPanel.H, oPanel.L, Me.m_dblThickness) / 100)
                     End If
 
                 Case 2 'aggiuntiva
-                    If m_cPanel.IsCurvedPanel Then
+                    If Me.m_cGPanel Is Nothing AndAlso m_cPanel.IsCurvedPanel Then
                         dH = m_cPanel.ArcLenght
                     Else
-                        dH = Me.m_cPanel.H
+                        dH = oPanel.H
                     End If
 
                     ' Unlike options 0 and 1, the expression here gets the base size (the arc
                     ' length for a curved panel) as its H argument, not the panel's H.
-                    dH = dH + Utils.EvaluateExpression(Me.m_strOverDimH, dH, Me.m_cPanel.L, Me.m_dblThickness)
+                    dH = dH + Utils.EvaluateExpression(Me.m_strOverDimH, dH, oPanel.L, Me.m_dblThickness)
 
             End Select
 
             Select Case Me.m_iIDOverDimL
 
                 Case 0 'misura assoluta
-                    dL = Me.m_cPanel.L + Utils.EvaluateExpression(Me.m_strOverDimL, Me.m_cPanel.H, Me.m_cPanel.L, Me.m_dblThickness)
+                    dL = oPanel.L + Utils.EvaluateExpression(Me.m_strOverDimL, oPanel.H, oPanel.L, Me.m_dblThickness)
 
                 Case 1 'percentuale
-                    dL = Me.m_cPanel.L + (Me.m_cPanel.L * Utils.EvaluateExpression(Me.m_strOverDimL, Me.m_cPanel.H, Me.m_cPanel.L, Me.m_dblThickness) / 100)
+                    dL = oPanel.L + (oPanel.L * Utils.EvaluateExpression(Me.m_strOverDimL, oPanel.H, oPanel.L, Me.m_dblThickness) / 100)
 
                 Case 2 'aggiuntiva
-                    dL = Me.m_cPanel.L + Utils.EvaluateExpression(Me.m_strOverDimL, Me.m_cPanel.H, Me.m_cPanel.L, Me.m_dblThickness)
+                    dL = oPanel.L + Utils.EvaluateExpression(Me.m_strOverDimL, oPanel.H, oPanel.L, Me.m_dblThickness)
 
             End Select
 
             Select Case Me.m_iIDOverDimS
 
                 Case 0 'misura assoluta
-                    dS = Me.m_dblThickness + Utils.EvaluateExpression(Me.m_strOverDimS, Me.m_cPanel.H, Me.m_cPanel.L, Me.m_dblThickness)
+                    dS = Me.m_dblThickness + Utils.EvaluateExpression(Me.m_strOverDimS, oPanel.H, oPanel.L, Me.m_dblThickness)
 
                 Case 1 'percentuale
-                    dS = Me.m_dblThickness + (Me.m_dblThickness * Utils.EvaluateExpression(Me.m_strOverDimS, Me.m_cPanel.H, Me.m_cPanel.L, Me.m_dblThickness) / 100)
+                    dS = Me.m_dblThickness + (Me.m_dblThickness * Utils.EvaluateExpression(Me.m_strOverDimS, oPanel.H, oPanel.L, Me.m_dblThickness) / 100)
 
                 Case 2 'aggiuntiva
-                    dS = Me.m_dblThickness + Utils.EvaluateExpression(Me.m_strOverDimS, Me.m_cPanel.H, Me.m_cPanel.L, Me.m_dblThickness)
+                    dS = Me.m_dblThickness + Utils.EvaluateExpression(Me.m_strOverDimS, oPanel.H, oPanel.L, Me.m_dblThickness)
 
             End Select
 

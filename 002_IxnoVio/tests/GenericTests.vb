@@ -75,6 +75,8 @@ Public Class GenericTests
             Assert.Equal(2, attrs("GrainDirection").AttributeValue)
             Assert.Equal(1, attrs("UnitOfMeasure").AttributeValue)
             Assert.Equal(True, part.Attributes.Sets("Cover_0")("IsActive").AttributeValue)
+            ' The active cover's cut length comes from the generic panel's L.
+            Assert.Equal("716", CStr(part.Properties.GetValueByName("Cover1Total1")))
             Assert.Equal("2", part.Attributes.Sets("Border_1")("OveridimL").AttributeValue)
         End Using
     End Sub
