@@ -425,13 +425,13 @@ Partial Public Class Generic
 
     Public Sub GetBorderMaterialInformations(strMatCategory As String, strMaterialType As String, strMaterialName As String, cBorder As Border)
 
-        ' STORES INFORMATIONS RELATED TO THE CLASS
-        m_strMateriale = strMaterialName
-        m_strMaterialType = strMaterialType
-        m_strCatMaterial = strMatCategory
+        ' STORES INFORMATIONS RELATED TO THE BORDER
+        cBorder.Materiale = strMaterialName
+        cBorder.MaterialType = strMaterialType
+        cBorder.MaterialCategory = strMatCategory
 
         ' GETS INFORMATIONS ABOUT MASSES, CODE, DESCRIPTION AND MATERIAL TYPE 
-        populateBorderInformations(m_strCatMaterial, strMaterialName, cBorder)
+        populateBorderInformations(strMatCategory, strMaterialName, cBorder)
 
     End Sub
 

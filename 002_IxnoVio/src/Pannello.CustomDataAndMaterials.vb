@@ -354,15 +354,14 @@ Partial Public Class Pannello
         DataUtils.populatePanelInformations(m_strCatMaterial, strMaterialName, Me)
     End Sub
     ''' <summary>
-    ''' This also replaces the panel's own material fields, which SetCustomDataPanel writes
-    ''' afterwards.
+    ''' The material fields set here are the border's; the panel keeps its own.
     ''' </summary>
     Public Sub GetBorderMaterialInformations(ByVal strMatCategory As String, ByVal strMaterialType As String, ByVal strMaterialName As String, ByVal cBorder As Border)
-        m_strMateriale = strMaterialName
-        m_strMaterialType = strMaterialType
-        m_strCatMaterial = strMatCategory
+        cBorder.Materiale = strMaterialName
+        cBorder.MaterialType = strMaterialType
+        cBorder.MaterialCategory = strMatCategory
 
-        DataUtils.populateBorderInformations(m_strCatMaterial, strMaterialName, cBorder)
+        DataUtils.populateBorderInformations(strMatCategory, strMaterialName, cBorder)
     End Sub
 
 #End Region
